@@ -24,12 +24,14 @@ Partial Class frmMain
     Private Sub InitializeComponent()
         Me.mnuMain = New System.Windows.Forms.MenuStrip()
         Me.mnuTraceRoute = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuPacketSpy = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuIPSpy = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuMain.SuspendLayout()
         Me.SuspendLayout()
         '
         'mnuMain
         '
-        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuTraceRoute})
+        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuPacketSpy, Me.mnuIPSpy, Me.mnuTraceRoute})
         Me.mnuMain.Location = New System.Drawing.Point(0, 0)
         Me.mnuMain.Name = "mnuMain"
         Me.mnuMain.Size = New System.Drawing.Size(600, 24)
@@ -39,6 +41,16 @@ Partial Class frmMain
         '
         Me.mnuTraceRoute.Name = "mnuTraceRoute"
         Me.mnuTraceRoute.Text = "&Trace Route"
+        '
+        'mnuPacketSpy
+        '
+        Me.mnuPacketSpy.Name = "mnuPacketSpy"
+        Me.mnuPacketSpy.Text = "&Packet Spy"
+        '
+        'mnuIPSpy
+        '
+        Me.mnuIPSpy.Name = "mnuIPSpy"
+        Me.mnuIPSpy.Text = "&IP Spy"
         '
         'frmMain
         '
@@ -58,4 +70,6 @@ Partial Class frmMain
     End Sub
     Friend WithEvents mnuMain As System.Windows.Forms.MenuStrip
     Friend WithEvents mnuTraceRoute As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPacketSpy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuIPSpy As System.Windows.Forms.ToolStripMenuItem
 End Class

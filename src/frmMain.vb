@@ -4,4 +4,14 @@ Public Class frmMain
         Dim frm As New frmTraceRoute
         frm.Show(Me)
     End Sub
+
+    Private Sub mnuPacketSpy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPacketSpy.Click
+        Dim frm As New frmPacketSpy
+        frm.Show(Me)
+    End Sub
+
+    Private Sub mnuIPSpy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIPSpy.Click
+        Dim frm As New frmIPSpy
+        frm.Show(Me)
+    End Sub
 End Class

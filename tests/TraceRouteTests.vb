@@ -33,7 +33,7 @@ Public Class TraceRouteTests
     Public Sub EmptyAddressIsRefused()
         Dim frm As frmTraceRoute = OpenFromMenu(Of frmTraceRoute)(main.mnuTraceRoute)
         frm.txtIP.Text = "  "
-        Dim texts As List(Of String) = MessagesOf(Sub() frm.btnTraceRoute.PerformClick())
+        Dim texts As List(Of String) = DialogsOf(Sub() frm.btnTraceRoute.PerformClick())
         Assert.Equal({"Please enter the ip or hostname to trace."}, texts)
         Assert.Equal("Ready", frm.lblStatus.Text)
         Assert.True(frm.txtIP.Enabled)

@@ -5,6 +5,8 @@ Imports System.Reflection
 ''' <summary>Drives the program's forms the way a user does: show, pump messages, read back.</summary>
 Module UI
 
+    Private Const Hidden As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+
     ''' <summary>Pumps messages until the condition holds or the time runs out.</summary>
     Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 20) As Boolean
         Dim till As Date = Date.Now.AddSeconds(seconds)
@@ -19,14 +21,13 @@ Module UI
     ''' <summary>The program's main form, as its application object creates it.</summary>
     Function MainForm() As Form
         Dim app As New Global.javaSpy.My.MyApplication
-        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
-        app.GetType.GetMethod("OnCreateMainForm", flags).Invoke(app, Nothing)
-        Dim frm As Form = CType(app.GetType.GetProperty("MainForm", flags).GetValue(app), Form)
+        app.GetType.GetMethod("OnCreateMainForm", Hidden).Invoke(app, Nothing)
+        Dim frm As Form = CType(app.GetType.GetProperty("MainForm", Hidden).GetValue(app), Form)
         frm.Show()
         Return frm
     End Function
 
-    ''' <summary>Clicks a main menu item and returns the form it opened.</summary>
+    ''' <summary>Clicks a menu item and returns the form it opened.</summary>
     Function OpenFromMenu(Of T As Form)(ByVal item As ToolStripItem) As T
         item.PerformClick()
         Dim frm As T = Application.OpenForms.OfType(Of T).Last
@@ -34,14 +35,28 @@ Module UI
         Return frm
     End Function
 
-    ''' <summary>Runs the action and closes the message boxes it shows; returns their texts.</summary>
-    Function MessagesOf(ByVal action As Action) As List(Of String)
+    ''' <summary>
+    ''' Runs the action and answers each modal dialog it opens: a message box is closed, an input
+    ''' box gets the input (Cancel when Nothing), any other dialog goes to answer. Returns the
+    ''' texts that the message and input boxes showed.
+    ''' </summary>
+    Function DialogsOf(ByVal action As Action, Optional ByVal input As String = Nothing, Optional ByVal answer As Action(Of Form) = Nothing) As List(Of String)
         Dim texts As New List(Of String)
+        Dim answered As New HashSet(Of Form)
         Dim closer As New Timer With {.Interval = 50}
         AddHandler closer.Tick, Sub()
-                                    For Each box As Form In Application.OpenForms.OfType(Of Form).Where(Function(f) f.GetType.Name = "MessageBoxForm").ToList
-                                        texts.Add(CStr(box.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(box)))
-                                        box.Close()
+                                    For Each box As Form In Application.OpenForms.OfType(Of Form).Where(Function(f) f.Modal AndAlso f.Visible AndAlso Not answered.Contains(f)).ToList
+                                        answered.Add(box)
+                                        If box.GetType.Name = "MessageBoxForm" Then
+                                            texts.Add(CStr(box.GetType.GetField("msgbox_text", Hidden).GetValue(box)))
+                                            box.Close()
+                                        ElseIf box.GetType Is GetType(Form) Then
+                                            texts.Add(box.Controls.OfType(Of Label).First.Text)
+                                            If input IsNot Nothing Then box.Controls.OfType(Of TextBox).First.Text = input
+                                            box.DialogResult = If(input Is Nothing, DialogResult.Cancel, DialogResult.OK)
+                                        ElseIf answer IsNot Nothing Then
+                                            answer(box)
+                                        End If
                                     Next
                                 End Sub
         closer.Start()
@@ -52,6 +67,23 @@ Module UI
             closer.Dispose()
         End Try
         Return texts
+    End Function
+
+    ''' <summary>Answers a file dialog with a file name, as if typed and confirmed.</summary>
+    Function ChooseFile(ByVal dialog As FileDialog, ByVal fileName As String) As Action(Of Form)
+        Return Sub(box)
+                   CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(dialog), ComboBox).Text = fileName
+                   CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(dialog), Button).PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>A port that nothing on this machine listens on now.</summary>
+    Function FreePort() As Integer
+        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port As Integer = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+        probe.Stop()
+        Return port
     End Function
 
     ''' <summary>Closes every form a test left open.</summary>
