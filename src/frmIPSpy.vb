@@ -47,6 +47,21 @@ Public Class frmIPSpy
     ''' Passed to clsTcpServer as its client limit.
     ''' </summary>
     Private Const DefaultMaxClients As Integer = 1
+
+    ''' <summary>
+    ''' The connected peers and what went each way since the last connect or listen; a packet is
+    ''' one send or one received block. Connection Details (frmIPStats) reads them.
+    ''' </summary>
+    Public ReadOnly Property ClientDisplayText As String = ""
+    Public ReadOnly Property ClientBytesRecvCount As Long
+    Public ReadOnly Property ClientBytesSentCount As Long
+    Public ReadOnly Property ClientPacketsRecvCount As Long
+    Public ReadOnly Property ClientPacketsSentCount As Long
+    Public ReadOnly Property ServerDisplayText As String = ""
+    Public ReadOnly Property ServerBytesRecvCount As Long
+    Public ReadOnly Property ServerBytesSentCount As Long
+    Public ReadOnly Property ServerPacketsRecvCount As Long
+    Public ReadOnly Property ServerPacketsSentCount As Long
 #End Region
 
 #Region " Functions "
@@ -81,6 +96,7 @@ Public Class frmIPSpy
         Me.hexClientIn.SelectionStart = Me.hexClientIn.ByteProvider.Length
         Me.hexClientIn.ScrollByteIntoView(Me.hexClientIn.SelectionStart - 1)
         Me.clientBytes += byteData.Length
+        Me._ClientBytesRecvCount += byteData.Length : Me._ClientPacketsRecvCount += 1
         Me.lblClient.Text = "Client: Recv " & Me.clientBytes.ToString & " byte(s)"
         Me.clientUpdate = Now
         ' Always returns an empty array.
@@ -98,6 +114,7 @@ Public Class frmIPSpy
         Me.hexServerIn.SelectionStart = Me.hexServerIn.ByteProvider.Length
         Me.hexServerIn.ScrollByteIntoView(Me.hexServerIn.SelectionStart - 1)
         Me.serverBytes += byteData.Length
+        Me._ServerBytesRecvCount += byteData.Length : Me._ServerPacketsRecvCount += 1
         Me.lblServer.Text = "Server: Recv " & Me.serverBytes.ToString & " byte(s)"
         Me.serverUpdate = Now
         Return CType(Array.CreateInstance(GetType(Byte), 0), Byte())
@@ -114,6 +131,7 @@ Public Class frmIPSpy
         Me.hexClientIn.SelectionStart = Me.hexClientIn.ByteProvider.Length
         Me.hexClientIn.ScrollByteIntoView(Me.hexClientIn.SelectionStart - 1)
         Me.clientBytes += byteData.Length
+        Me._ClientBytesRecvCount += byteData.Length : Me._ClientPacketsRecvCount += 1
         Me.lblClient.Text = "Client: Recv " & Me.clientBytes.ToString & " byte(s)"
         Me.clientUpdate = Now
         Return CType(Array.CreateInstance(GetType(Byte), 0), Byte())
@@ -130,6 +148,7 @@ Public Class frmIPSpy
         Me.hexServerIn.SelectionStart = Me.hexServerIn.ByteProvider.Length
         Me.hexServerIn.ScrollByteIntoView(Me.hexServerIn.SelectionStart - 1)
         Me.serverBytes += byteData.Length
+        Me._ServerBytesRecvCount += byteData.Length : Me._ServerPacketsRecvCount += 1
         Me.lblServer.Text = "Server: Recv " & Me.serverBytes.ToString & " byte(s)"
         Me.serverUpdate = Now
         Return CType(Array.CreateInstance(GetType(Byte), 0), Byte())
@@ -144,6 +163,7 @@ Public Class frmIPSpy
             Me._tcpServerClient = newClient
             Me._tcpServerClient.StartListen(AddressOf Me.TcpServerDataRecvByteCallback)
             Me.serverText = "Server: Connection from " & newClient.ToString
+            Me._ServerDisplayText = newClient.ToString
             Me.lblServer.Text = Me.serverText
             Me.serverUpdate = Now
         End If
@@ -184,6 +204,7 @@ Public Class frmIPSpy
             Me.serverUpdate = Now
             Me._tcpServerClient.Dispose()
             Me._tcpServerClient = Nothing
+            Me._ServerDisplayText = ""
         End If
     End Sub
 
@@ -322,6 +343,8 @@ Public Class frmIPSpy
                             Me._tcpClient = New clsTcpClient(ipAddr.ToString(), CInt(Val(Me.txtClientPort.Text)), AddressOf Me.ClientDisconnectCallback)
                             Me._tcpClient.StartListen(AddressOf Me.TcpClientDataRecvByteCallback)
                             Me.clientText = "Client: Connected to " & ipAddr.ToString & ":" & Val(Me.txtClientPort.Text)
+                            Me._ClientDisplayText = ipAddr.ToString & ":" & Val(Me.txtClientPort.Text)
+                            Me._ClientBytesRecvCount = 0 : Me._ClientBytesSentCount = 0 : Me._ClientPacketsRecvCount = 0 : Me._ClientPacketsSentCount = 0
                             Me.lblClient.Text = Me.clientText
                         End If
                     Else
@@ -376,6 +399,8 @@ Public Class frmIPSpy
                             Me._udpClient = New clsUdpClient(ipAddr.ToString(), CInt(Val(Me.txtClientPort.Text)))
                             Me._udpClient.StartListen(AddressOf Me.UdpClientDataRecvByteCallback)
                             Me.clientText = "Client: Connected to " & ipAddr.ToString & ":" & Val(Me.txtClientPort.Text)
+                            Me._ClientDisplayText = ipAddr.ToString & ":" & Val(Me.txtClientPort.Text)
+                            Me._ClientBytesRecvCount = 0 : Me._ClientBytesSentCount = 0 : Me._ClientPacketsRecvCount = 0 : Me._ClientPacketsSentCount = 0
                             Me.lblClient.Text = Me.clientText
                         End If
                     Else
@@ -419,6 +444,7 @@ Public Class frmIPSpy
                     Dim bBytes As Byte() = Me._clientOut.Bytes.GetBytes
                     Me._tcpClient.Send(bBytes)
                     Me.lblClient.Text = "Client: Sent " & bBytes.Length.ToString & " byte(s)"
+                    Me._ClientBytesSentCount += bBytes.Length : Me._ClientPacketsSentCount += 1
                     Me.clientUpdate = Now
                 Catch ex As Exception
                     MessageBox.Show("Error: " & ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -433,6 +459,7 @@ Public Class frmIPSpy
                     Dim bBytes As Byte() = Me._clientOut.Bytes.GetBytes
                     Me._udpClient.Send(bBytes)
                     Me.lblClient.Text = "Client: Sent " & bBytes.Length.ToString & " byte(s)"
+                    Me._ClientBytesSentCount += bBytes.Length : Me._ClientPacketsSentCount += 1
                     Me.clientUpdate = Now
                 Catch ex As Exception
                     MessageBox.Show("Error: " & ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -469,6 +496,8 @@ Public Class frmIPSpy
                         Me._tcpServer.StartListener(AddressOf Me.ServerNewClientCallback)
                         Me.serverText = "Server: Listening on port " & Val(Me.txtServerPort.Text)
                         Me.lblServer.Text = Me.serverText
+                        Me._ServerDisplayText = ""
+                        Me._ServerBytesRecvCount = 0 : Me._ServerBytesSentCount = 0 : Me._ServerPacketsRecvCount = 0 : Me._ServerPacketsSentCount = 0
                     Else
                         Me.txtServerPort.Focus()
                         Throw New Exception("Please enter the port.")
@@ -517,6 +546,8 @@ Public Class frmIPSpy
                         ' UDP has no accept step, so the server is ready as soon as it is bound.
                         Me.serverText = "Server: Binded to port " & Val(Me.txtServerPort.Text)
                         Me.lblServer.Text = Me.serverText
+                        Me._ServerDisplayText = ""
+                        Me._ServerBytesRecvCount = 0 : Me._ServerBytesSentCount = 0 : Me._ServerPacketsRecvCount = 0 : Me._ServerPacketsSentCount = 0
                     Else
                         Me.txtServerPort.Focus()
                         Throw New Exception("Please enter the port.")
@@ -557,6 +588,7 @@ Public Class frmIPSpy
                         Dim bBytes As Byte() = Me._serverOut.Bytes.GetBytes
                         Me._tcpServerClient.Send(bBytes)
                         Me.lblServer.Text = "Server: Sent " & bBytes.Length.ToString & " byte(s)"
+                        Me._ServerBytesSentCount += bBytes.Length : Me._ServerPacketsSentCount += 1
                         Me.serverUpdate = Now
                     Catch ex As Exception
                         MessageBox.Show("Error: " & ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -574,6 +606,7 @@ Public Class frmIPSpy
                     Dim bBytes As Byte() = Me._serverOut.Bytes.GetBytes
                     Me._udpServer.Send(bBytes)
                     Me.lblServer.Text = "Server: Sent " & bBytes.Length.ToString & " byte(s)"
+                    Me._ServerBytesSentCount += bBytes.Length : Me._ServerPacketsSentCount += 1
                     Me.serverUpdate = Now
                 Catch ex As Exception
                     MessageBox.Show("Error: " & ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)

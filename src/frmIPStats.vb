@@ -83,7 +83,7 @@ Public Class frmIPStats
         With lvServer
             ' IIf evaluates every branch, so the port text is read even when disconnected. Val
             ' turns "8080x" into 8080 and non-numeric text into 0.
-            .Items("Status").SubItems(1).Text = IIf(_thisHost.btnServerCmd.Tag, IIf(_thisHost.ServerDisplayText <> "", "Connected", IIf(_thisHost.radTCP.Checked, "Listening on", "Binded to") + " port " + CStr(Val(_thisHost.txtServerPort.Text))), "Disconnected")
+            .Items("Status").SubItems(1).Text = IIf(_thisHost.btnServerCmd.Tag, IIf(_thisHost.ServerDisplayText <> "", "Connected", IIf(_thisHost.radTCPIP.Checked, "Listening on", "Binded to") + " port " + CStr(Val(_thisHost.txtServerPort.Text))), "Disconnected")
             ' UDP has no accepted peer, so its counters also show while only bound.
             If .Items("Status").SubItems(1).Text = "Connected" Or _
                 (.Items("Status").SubItems(1).Text <> "Disconnected" And _

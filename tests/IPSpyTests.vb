@@ -142,4 +142,23 @@ Public Class IPSpyTests
         Assert.Equal({"Cannot find ""zz"""}, DialogsOf(Sub() frm.btnFind.PerformClick(), "zz").Skip(1))
         Assert.Equal(2L, box.SelectionStart)
     End Sub
+
+    <Fact>
+    Public Sub ConnectionDetailsCountTheTraffic()
+        ListenAndConnect("127.0.0.1")
+        Assert.True(WaitFor(Function() frm.lblServer.Text.StartsWith("Server: Connection from")))
+        SendAndReceive(frm.hexClientOut, frm.btnClientSendData, frm.hexServerIn, {1, 2, 3, 4})
+        SendAndReceive(frm.hexServerOut, frm.btnServerSendData, frm.hexClientIn, {5, 6})
+        Dim details As New frmIPStats(frm)
+        details.Show(frm)
+        Dim values As Func(Of ListView, String()) = Function(lv) lv.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text).ToArray
+        Assert.Equal({"Connected", "127.0.0.1:" & port, "2", "4", "1", "1"}, values(details.lvClient))
+        Dim server As String() = values(details.lvServer)
+        Assert.Equal("Connected", server(0))
+        Assert.StartsWith("127.0.0.1:", server(1))
+        Assert.Equal({"4", "2", "1", "1"}, server.Skip(2))
+
+        Click(frm.btnClientCmd)
+        Assert.True(WaitFor(Function() values(details.lvClient)(0) = "Disconnected" AndAlso values(details.lvServer)(0) = "Listening on port " & port, 5))
+    End Sub
 End Class
