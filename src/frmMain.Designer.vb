@@ -26,12 +26,13 @@ Partial Class frmMain
         Me.mnuTraceRoute = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPacketSpy = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuIPSpy = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuNetSpy = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuMain.SuspendLayout()
         Me.SuspendLayout()
         '
         'mnuMain
         '
-        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuPacketSpy, Me.mnuIPSpy, Me.mnuTraceRoute})
+        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuNetSpy, Me.mnuPacketSpy, Me.mnuIPSpy, Me.mnuTraceRoute})
         Me.mnuMain.Location = New System.Drawing.Point(0, 0)
         Me.mnuMain.Name = "mnuMain"
         Me.mnuMain.Size = New System.Drawing.Size(600, 24)
@@ -51,6 +52,11 @@ Partial Class frmMain
         '
         Me.mnuIPSpy.Name = "mnuIPSpy"
         Me.mnuIPSpy.Text = "&IP Spy"
+        '
+        'mnuNetSpy
+        '
+        Me.mnuNetSpy.Name = "mnuNetSpy"
+        Me.mnuNetSpy.Text = "&Net Spy"
         '
         'frmMain
         '
@@ -72,4 +78,5 @@ Partial Class frmMain
     Friend WithEvents mnuTraceRoute As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuPacketSpy As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuIPSpy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuNetSpy As System.Windows.Forms.ToolStripMenuItem
 End Class

@@ -14,4 +14,9 @@ Public Class frmMain
         Dim frm As New frmIPSpy
         frm.Show(Me)
     End Sub
+
+    Private Sub mnuNetSpy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNetSpy.Click
+        Dim frm As New frmNetSpy
+        frm.Show(Me)
+    End Sub
 End Class

@@ -24,15 +24,13 @@ Public Class frmNetSpy
     End Structure
 
     ' Win32 API calls for resolving network information
-    Private Declare Function GetTcpTable Lib "IPhlpAPI" (ByVal pTcpTable() As Byte, ByRef pdwSize As Integer, ByVal bOrder As Integer) As Integer
-    Private Declare Function GetUdpTable Lib "IPhlpAPI" (ByVal pUdpTable() As Byte, ByRef pdwSize As Integer, ByVal bOrder As Integer) As Integer
-    Private Declare Function lstrcpyA Lib "kernel32" (ByVal ret As String, ByVal ptr As Integer) As Integer
-    Private Declare Function lstrlenA Lib "kernel32" (ByVal ptr As Integer) As Integer
+    Private Declare Function lstrcpyA Lib "kernel32" (ByVal ret As String, ByVal ptr As IntPtr) As IntPtr
+    Private Declare Function lstrlenA Lib "kernel32" (ByVal ptr As IntPtr) As Integer
     ''' <summary>
     ''' inet_ntoa returns a pointer to a buffer inside Winsock that the next call overwrites, so
     ''' GetStrFromPtrA copies the text out at once.
     ''' </summary>
-    Private Declare Function inet_ntoa Lib "wsock32" (ByVal addr As Integer) As Integer
+    Private Declare Function inet_ntoa Lib "wsock32" (ByVal addr As Integer) As IntPtr
     ''' <summary>
     ''' Ports sit in network byte order in the low 16 bits, and ntohs swaps them. Port 80 read as
     ''' 20480 (0x5000) becomes 80.
@@ -126,7 +124,7 @@ Public Class frmNetSpy
     ''' <summary>
     ''' The length is read first so the returned string has exactly the native string's length.
     ''' </summary>
-    Private Function GetStrFromPtrA(ByVal lpszA As Integer) As String
+    Private Function GetStrFromPtrA(ByVal lpszA As IntPtr) As String
         'Retrieve an ANSI string from pointer.
         GetStrFromPtrA = New String(Chr(0), lstrlenA(lpszA))
         lstrcpyA(GetStrFromPtrA, lpszA)
@@ -257,7 +255,7 @@ Public Class frmNetSpy
             Dim RowTCP As MIB_TCPROW
             rowlen = Runtime.InteropServices.Marshal.SizeOf(GetType(MIB_TCPROW)) 'Length of each row
             'Retrieve the number of rows. (DWORD -> 4 bytes=int)
-            Value = Runtime.InteropServices.Marshal.ReadInt32(nbyte, 0)
+            Value = BitConverter.ToInt32(nbyte, 0)
             For counter = 0 To Value - 1
                 'Retrieve each record separately. Needs to be allocated upon each record retrieval.
                 ptrres = Runtime.InteropServices.Marshal.AllocHGlobal(rowlen) 'Temp buffer
@@ -307,7 +305,7 @@ Public Class frmNetSpy
             Dim rowlen As Integer
             Dim RowUDP As MIB_UDPROW
             rowlen = Runtime.InteropServices.Marshal.SizeOf(GetType(MIB_UDPROW))
-            Value = Runtime.InteropServices.Marshal.ReadInt32(nbyte, 0)
+            Value = BitConverter.ToInt32(nbyte, 0)
             For counter = 0 To Value - 1
                 'Retrieve each record separately. Needs to be allocated upon each record retrieval.
                 ptrres = Runtime.InteropServices.Marshal.AllocHGlobal(rowlen) 'Temp buffer

@@ -10,7 +10,7 @@ Public Class frmNetStats
 
     'IP Stats Structure
     <StructLayoutAttribute(LayoutKind.Sequential)> _
-    Private Structure MIB_IPSTATS
+    Friend Structure MIB_IPSTATS
         ''' <summary>
         ''' The fields must stay in this order. The API fills the structure by position, so a moved,
         ''' added or removed field shifts every value after it. Each counter is read as a signed
@@ -43,7 +43,7 @@ Public Class frmNetStats
 
     'Creates TCP Stats Structure
     <StructLayoutAttribute(LayoutKind.Sequential)> _
-    Private Structure MIB_TCPSTATS
+    Friend Structure MIB_TCPSTATS
         ''' <summary>
         ''' The fields are filled by position, so their order must not change. lvTCP rows 0 to 14
         ''' follow this same order.
@@ -67,7 +67,7 @@ Public Class frmNetStats
 
     'Creates UDP Stats Structure
     <StructLayoutAttribute(LayoutKind.Sequential)> _
-    Private Structure MIB_UDPSTATS
+    Friend Structure MIB_UDPSTATS
         ''' <summary>
         ''' The fields are filled by position. lvUDP rows 0 to 4 follow this same order.
         ''' </summary>
@@ -83,21 +83,13 @@ Public Class frmNetStats
 #Region "Win32 API Calls"
 
     'IP Helper statistics functions
-    Private Declare Function GetIpStatistics Lib "IPhlpAPI" (ByRef pStats As MIB_IPSTATS) As Integer
-    ''' <summary>
-    ''' ByRef passes the structure's address, and the call writes the counters into it. This
-    ''' structure is declared further down, which Visual Basic allows.
-    ''' </summary>
-    Private Declare Function GetIcmpStatistics Lib "IPhlpAPI" (ByRef pStats As MIBICMPINFO) As Integer
-    Private Declare Function GetTcpStatistics Lib "IPhlpAPI" (ByRef pStats As MIB_TCPSTATS) As Integer
-    Private Declare Function GetUdpStatistics Lib "IPhlpAPI" (ByRef pStats As MIB_UDPSTATS) As Integer
 
     'Should Receive Success from API Calls
     Private Const ERROR_SUCCESS As Integer = 0
 
     'ICMP Stats, uses both incoming and outgoing structures
     <StructLayoutAttribute(LayoutKind.Sequential)> _
-    Private Structure MIBICMPINFO
+    Friend Structure MIBICMPINFO
         ''' <summary>
         ''' The inbound block comes first and the outbound block second. Swapping these two fields
         ''' would swap the In Value and Out Value columns.
@@ -110,7 +102,7 @@ Public Class frmNetStats
     ''' column and its Out column.
     ''' </summary>
     <StructLayoutAttribute(LayoutKind.Sequential)> _
-    Private Structure MIBICMPSTATS
+    Friend Structure MIBICMPSTATS
         Dim dwMsgs As Integer
         Dim dwErrors As Integer
         Dim dwDestUnreachs As Integer
