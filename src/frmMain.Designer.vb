@@ -27,12 +27,13 @@ Partial Class frmMain
         Me.mnuPacketSpy = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuIPSpy = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuNetSpy = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuWindowSpy = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuMain.SuspendLayout()
         Me.SuspendLayout()
         '
         'mnuMain
         '
-        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuNetSpy, Me.mnuPacketSpy, Me.mnuIPSpy, Me.mnuTraceRoute})
+        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuWindowSpy, Me.mnuNetSpy, Me.mnuPacketSpy, Me.mnuIPSpy, Me.mnuTraceRoute})
         Me.mnuMain.Location = New System.Drawing.Point(0, 0)
         Me.mnuMain.Name = "mnuMain"
         Me.mnuMain.Size = New System.Drawing.Size(600, 24)
@@ -58,6 +59,11 @@ Partial Class frmMain
         Me.mnuNetSpy.Name = "mnuNetSpy"
         Me.mnuNetSpy.Text = "&Net Spy"
         '
+        'mnuWindowSpy
+        '
+        Me.mnuWindowSpy.Name = "mnuWindowSpy"
+        Me.mnuWindowSpy.Text = "&Window Spy"
+        '
         'frmMain
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -79,4 +85,5 @@ Partial Class frmMain
     Friend WithEvents mnuPacketSpy As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuIPSpy As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuNetSpy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuWindowSpy As System.Windows.Forms.ToolStripMenuItem
 End Class

@@ -19,4 +19,9 @@ Public Class frmMain
         Dim frm As New frmNetSpy
         frm.Show(Me)
     End Sub
+
+    Private Sub mnuWindowSpy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWindowSpy.Click
+        Dim frm As New frmWindowSpy(Nothing)
+        frm.Show(Me)
+    End Sub
 End Class

@@ -438,7 +438,7 @@ Public Class frmProcessSpy
         Handles mnuProcessProps.Click
         If tvSpy.SelectedNode.Tag Is Nothing Then Exit Sub
         _showWaitCursor(True)
-        Dim frmProps As New frmProcessProps(tvSpy.SelectedNode.Tag)
+        Dim frmProps As New frmProcessProps(CType(tvSpy.SelectedNode.Tag, Process))
         frmProps.Show(Me)
         frmProps = Nothing
         _showWaitCursor(False)
@@ -470,7 +470,7 @@ Public Class frmProcessSpy
         Handles mnuThreadProps.Click
         If tvSpy.SelectedNode.Tag Is Nothing Then Exit Sub
         _showWaitCursor(True)
-        Dim frmProps As New frmThreadProps(tvSpy.SelectedNode.Tag, tvSpy.SelectedNode.Name)
+        Dim frmProps As New frmThreadProps(CType(tvSpy.SelectedNode.Tag, Process), tvSpy.SelectedNode.Name)
         frmProps.Show(Me)
         frmProps = Nothing
         _showWaitCursor(False)

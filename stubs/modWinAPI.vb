@@ -1,9 +1,13 @@
 ' Stand-in for the Windows API that the program declares in src/modWinAPI.vb, compiled where
 ' Windows is absent. IP Helper: the same MIB row tables and counter structures, filled from
-' System.Net.NetworkInformation.IPGlobalProperties (IPv4 only).
+' System.Net.NetworkInformation.IPGlobalProperties (IPv4 only). user32: answered over this
+' program's own windows, the open forms and their controls; a window's process is this process
+' and its thread the UI thread, by its system thread id.
 Imports System.Net
 Imports System.Net.NetworkInformation
 Imports System.Net.Sockets
+Imports System.Reflection
+Imports System.Text
 Imports javaSpy.frmNetStats
 
 Friend Module modWinAPI
@@ -166,6 +170,226 @@ Friend Module modWinAPI
             .dwAddrMaskReps = Dword(icmp.AddressMaskRepliesSent)
         End With
         Return 0
+    End Function
+#End Region
+
+#Region "user32"
+    Friend Delegate Function EnumWindowsProc(ByVal hWnd As IntPtr, ByVal lParam As IntPtr) As Boolean
+
+    Friend Structure RECT
+        Dim Left As Integer
+        Dim Top As Integer
+        Dim Right As Integer
+        Dim Bottom As Integer
+    End Structure
+
+    Private Declare Function gettid Lib "libc" () As Integer
+
+    ''' <summary>The control behind a handle, or Nothing where the handle names none.</summary>
+    Private Function Window(ByVal hWnd As IntPtr) As Control
+        Dim ctl As Control = Control.FromHandle(hWnd)
+        Return If(ctl Is Nothing OrElse ctl.IsDisposed, Nothing, ctl)
+    End Function
+
+    ''' <summary>Copies text into an API string buffer of the given size; returns its length.</summary>
+    Private Function CopyText(ByVal text As String, ByVal buffer As StringBuilder, ByVal size As Integer) As Integer
+        If size < 1 Then Return 0
+        buffer.Clear.Append(text, 0, Math.Min(text.Length, size - 1))
+        Return buffer.Length
+    End Function
+
+    Private Function HandleOf(ByVal ctl As Control) As IntPtr
+        Return If(ctl Is Nothing, IntPtr.Zero, ctl.Handle)
+    End Function
+
+    ''' <summary>The top-level windows: the open forms that sit in no other control.</summary>
+    Private Function TopLevelWindows() As List(Of Control)
+        Return Application.OpenForms.Cast(Of Form).Where(Function(f) f.Parent Is Nothing).Cast(Of Control).ToList
+    End Function
+
+    Friend Function EnumWindows(ByVal lpEnumFunc As EnumWindowsProc, ByVal lParam As IntPtr) As Boolean
+        For Each top As Control In TopLevelWindows()
+            If Not lpEnumFunc(top.Handle, lParam) Then Return False
+        Next
+        Return True
+    End Function
+
+    ''' <summary>Every descendant, each before its own children, as the API walks them.</summary>
+    Friend Function EnumChildWindows(ByVal hWndParent As IntPtr, ByVal lpEnumFunc As EnumWindowsProc, ByVal lParam As IntPtr) As Boolean
+        Dim parent As Control = Window(hWndParent)
+        If parent Is Nothing Then Return False
+        For Each child As Control In parent.Controls.Cast(Of Control).ToList
+            If Not lpEnumFunc(child.Handle, lParam) OrElse Not EnumChildWindows(child.Handle, lpEnumFunc, lParam) Then Return False
+        Next
+        Return True
+    End Function
+
+    ''' <summary>GW_CHILD (5) gives the first child, GW_HWNDNEXT (2) the next window at the same level.</summary>
+    Friend Function GetWindow(ByVal hWnd As IntPtr, ByVal uCmd As Integer) As IntPtr
+        Dim ctl As Control = Window(hWnd)
+        If ctl Is Nothing Then Return IntPtr.Zero
+        If uCmd = 5 Then Return If(ctl.Controls.Count > 0, ctl.Controls(0).Handle, IntPtr.Zero)
+        Dim siblings As List(Of Control) = If(ctl.Parent Is Nothing, TopLevelWindows(), ctl.Parent.Controls.Cast(Of Control).ToList)
+        Dim index As Integer = siblings.IndexOf(ctl)
+        Return If(index >= 0 AndAlso index + 1 < siblings.Count, siblings(index + 1).Handle, IntPtr.Zero)
+    End Function
+
+    Friend Function GetParent(ByVal hWnd As IntPtr) As IntPtr
+        Dim ctl As Control = Window(hWnd)
+        Return If(ctl Is Nothing, IntPtr.Zero, HandleOf(ctl.Parent))
+    End Function
+
+    Friend Function SetParent(ByVal hWndChild As IntPtr, ByVal hWndNewParent As IntPtr) As IntPtr
+        Dim ctl As Control = Window(hWndChild)
+        If ctl Is Nothing Then Return IntPtr.Zero
+        Dim previous As IntPtr = HandleOf(ctl.Parent)
+        ctl.Parent = Window(hWndNewParent)
+        Return previous
+    End Function
+
+    Friend Function GetWindowText(ByVal hWnd As IntPtr, ByVal lpString As StringBuilder, ByVal nMaxCount As Integer) As Integer
+        Dim ctl As Control = Window(hWnd)
+        Return If(ctl Is Nothing, 0, CopyText(ctl.Text, lpString, nMaxCount))
+    End Function
+
+    Friend Function GetWindowTextLength(ByVal hWnd As IntPtr) As Integer
+        Dim ctl As Control = Window(hWnd)
+        Return If(ctl Is Nothing, 0, ctl.Text.Length)
+    End Function
+
+    ''' <summary>The class of a window here is its control's type name.</summary>
+    Friend Function GetClassName(ByVal hWnd As IntPtr, ByVal lpClassName As StringBuilder, ByVal nMaxCount As Integer) As Integer
+        Dim ctl As Control = Window(hWnd)
+        Return If(ctl Is Nothing, 0, CopyText(ctl.GetType.Name, lpClassName, nMaxCount))
+    End Function
+
+    Friend Function IsWindow(ByVal hWnd As IntPtr) As Boolean
+        Return Window(hWnd) IsNot Nothing
+    End Function
+
+    Friend Function IsWindowVisible(ByVal hWnd As IntPtr) As Boolean
+        Dim ctl As Control = Window(hWnd)
+        Return ctl IsNot Nothing AndAlso ctl.Visible
+    End Function
+
+    Friend Function IsWindowEnabled(ByVal hWnd As IntPtr) As Boolean
+        Dim ctl As Control = Window(hWnd)
+        Return ctl IsNot Nothing AndAlso ctl.Enabled
+    End Function
+
+    ''' <summary>Returns True when the window was disabled before.</summary>
+    Friend Function EnableWindow(ByVal hWnd As IntPtr, ByVal bEnable As Boolean) As Boolean
+        Dim ctl As Control = Window(hWnd)
+        If ctl Is Nothing Then Return False
+        Dim wasDisabled As Boolean = Not ctl.Enabled
+        ctl.Enabled = bEnable
+        Return wasDisabled
+    End Function
+
+    Friend Function GetWindowThreadProcessId(ByVal hWnd As IntPtr, ByRef lpdwProcessId As Integer) As Integer
+        Dim ctl As Control = Window(hWnd)
+        If ctl Is Nothing Then Return 0
+        lpdwProcessId = Process.GetCurrentProcess.Id
+        Return CInt(ctl.Invoke(New Func(Of Integer)(AddressOf gettid)))
+    End Function
+
+    Friend Function GetWindowRect(ByVal hWnd As IntPtr, ByRef lpRect As RECT) As Boolean
+        Dim ctl As Control = Window(hWnd)
+        If ctl Is Nothing Then Return False
+        Dim bounds As Rectangle = If(ctl.Parent Is Nothing, ctl.Bounds, ctl.Parent.RectangleToScreen(ctl.Bounds))
+        lpRect = New RECT With {.Left = bounds.Left, .Top = bounds.Top, .Right = bounds.Right, .Bottom = bounds.Bottom}
+        Return True
+    End Function
+
+    ''' <summary>SW_HIDE (0) and SW_SHOW (5) set the visibility; the others also set a form's state.</summary>
+    Friend Function ShowWindow(ByVal hWnd As IntPtr, ByVal nCmdShow As Integer) As Boolean
+        Dim ctl As Control = Window(hWnd)
+        If ctl Is Nothing Then Return False
+        Dim wasVisible As Boolean = ctl.Visible
+        ctl.Visible = nCmdShow <> 0
+        Dim frm As Form = TryCast(ctl, Form)
+        If frm IsNot Nothing Then
+            Select Case nCmdShow
+                Case 1, 9 : frm.WindowState = FormWindowState.Normal
+                Case 3 : frm.WindowState = FormWindowState.Maximized
+                Case 6 : frm.WindowState = FormWindowState.Minimized
+            End Select
+        End If
+        Return wasVisible
+    End Function
+
+    ''' <summary>Only the z-order part: HWND_TOPMOST (-1) or HWND_NOTOPMOST (-2) for a form.</summary>
+    Friend Function SetWindowPos(ByVal hWnd As IntPtr, ByVal hWndInsertAfter As IntPtr, ByVal X As Integer, ByVal Y As Integer, ByVal cx As Integer, ByVal cy As Integer, ByVal uFlags As Integer) As Boolean
+        Dim frm As Form = TryCast(Window(hWnd), Form)
+        If frm Is Nothing Then Return False
+        If hWndInsertAfter.ToInt32 = -1 OrElse hWndInsertAfter.ToInt32 = -2 Then frm.TopMost = hWndInsertAfter.ToInt32 = -1
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' BM_CLICK clicks a button and WM_CUT, WM_COPY and WM_PASTE act on a text box; every other
+    ''' message goes to the control's own window procedure.
+    ''' </summary>
+    Friend Function SendMessage(ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As IntPtr
+        Dim ctl As Control = Window(hWnd)
+        If ctl Is Nothing Then Return IntPtr.Zero
+        Dim text As TextBoxBase = TryCast(ctl, TextBoxBase)
+        Select Case Msg
+            Case &HF5
+                If TypeOf ctl Is IButtonControl Then CType(ctl, IButtonControl).PerformClick()
+            Case &H300
+                If text IsNot Nothing Then text.Cut()
+            Case &H301
+                If text IsNot Nothing Then text.Copy()
+            Case &H302
+                If text IsNot Nothing Then text.Paste()
+            Case Else
+                Dim args As Object() = {Message.Create(hWnd, Msg, wParam, lParam)}
+                GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethod("SendMessage", BindingFlags.Static Or BindingFlags.NonPublic, Nothing, {GetType(Message).MakeByRefType}, Nothing).Invoke(Nothing, args)
+                Return CType(args(0), Message).Result
+        End Select
+        Return IntPtr.Zero
+    End Function
+
+    Friend Function PostMessage(ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As Boolean
+        Dim ctl As Control = Window(hWnd)
+        If ctl Is Nothing Then Return False
+        ctl.BeginInvoke(New Action(Sub() SendMessage(hWnd, Msg, wParam, lParam)))
+        Return True
+    End Function
+
+    ''' <summary>A form's menu is its MainMenuStrip; a drop-down is a submenu.</summary>
+    Friend Function GetMenu(ByVal hWnd As IntPtr) As IntPtr
+        Dim frm As Form = TryCast(Window(hWnd), Form)
+        Return If(frm Is Nothing, IntPtr.Zero, HandleOf(frm.MainMenuStrip))
+    End Function
+
+    Private Function MenuItem(ByVal hMenu As IntPtr, ByVal nPos As Integer) As ToolStripItem
+        Dim strip As ToolStrip = TryCast(Window(hMenu), ToolStrip)
+        Return If(strip Is Nothing OrElse nPos < 0 OrElse nPos >= strip.Items.Count, Nothing, strip.Items(nPos))
+    End Function
+
+    Friend Function GetMenuItemCount(ByVal hMenu As IntPtr) As Integer
+        Dim strip As ToolStrip = TryCast(Window(hMenu), ToolStrip)
+        Return If(strip Is Nothing, -1, strip.Items.Count)
+    End Function
+
+    ''' <summary>An item's id here is its position from 1; a submenu gives -1 and a separator 0.</summary>
+    Friend Function GetMenuItemID(ByVal hMenu As IntPtr, ByVal nPos As Integer) As Integer
+        Dim item As ToolStripItem = MenuItem(hMenu, nPos)
+        If item Is Nothing OrElse GetSubMenu(hMenu, nPos) <> IntPtr.Zero Then Return -1
+        Return If(TypeOf item Is ToolStripSeparator, 0, nPos + 1)
+    End Function
+
+    Friend Function GetSubMenu(ByVal hMenu As IntPtr, ByVal nPos As Integer) As IntPtr
+        Dim item As ToolStripMenuItem = TryCast(MenuItem(hMenu, nPos), ToolStripMenuItem)
+        Return If(item IsNot Nothing AndAlso item.HasDropDownItems, item.DropDown.Handle, IntPtr.Zero)
+    End Function
+
+    ''' <summary>Only by position (MF_BYPOSITION), as the program asks.</summary>
+    Friend Function GetMenuString(ByVal hMenu As IntPtr, ByVal uIDItem As Integer, ByVal lpString As StringBuilder, ByVal nMaxCount As Integer, ByVal uFlag As Integer) As Integer
+        Dim item As ToolStripItem = MenuItem(hMenu, uIDItem)
+        Return If(item Is Nothing, 0, CopyText(item.Text, lpString, nMaxCount))
     End Function
 #End Region
 

@@ -1,6 +1,5 @@
 Imports System.Net
 Imports System.Net.Sockets
-Imports System.Reflection
 Imports javaSpy
 
 Public Class NetSpyTests
@@ -127,7 +126,7 @@ Public Class NetSpyTests
 
     <Fact>
     Public Sub NetStatsCountersRiseWithTraffic()
-        frm.lblIcon.GetType.GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm.lblIcon, {EventArgs.Empty})
+        Raise(frm.lblIcon, "OnDoubleClick", EventArgs.Empty)
         Dim stats As frmNetStats = Application.OpenForms.OfType(Of frmNetStats).Single
         Assert.Equal("64", stats.lvIP.Items(1).SubItems(1).Text)
         Dim segments As Long = Counter(stats.lvTCP, "Segments sent")

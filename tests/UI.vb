@@ -77,6 +77,11 @@ Module UI
                End Sub
     End Function
 
+    ''' <summary>Raises a control's protected event method, such as OnKeyUp, as input would.</summary>
+    Sub Raise(ByVal target As Object, ByVal method As String, ByVal e As EventArgs)
+        target.GetType.GetMethod(method, Hidden).Invoke(target, {e})
+    End Sub
+
     ''' <summary>A port that nothing on this machine listens on now.</summary>
     Function FreePort() As Integer
         Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
