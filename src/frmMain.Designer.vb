@@ -28,12 +28,13 @@ Partial Class frmMain
         Me.mnuIPSpy = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuNetSpy = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuWindowSpy = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuProcessSpy = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuMain.SuspendLayout()
         Me.SuspendLayout()
         '
         'mnuMain
         '
-        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuWindowSpy, Me.mnuNetSpy, Me.mnuPacketSpy, Me.mnuIPSpy, Me.mnuTraceRoute})
+        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuWindowSpy, Me.mnuProcessSpy, Me.mnuNetSpy, Me.mnuPacketSpy, Me.mnuIPSpy, Me.mnuTraceRoute})
         Me.mnuMain.Location = New System.Drawing.Point(0, 0)
         Me.mnuMain.Name = "mnuMain"
         Me.mnuMain.Size = New System.Drawing.Size(600, 24)
@@ -64,6 +65,11 @@ Partial Class frmMain
         Me.mnuWindowSpy.Name = "mnuWindowSpy"
         Me.mnuWindowSpy.Text = "&Window Spy"
         '
+        'mnuProcessSpy
+        '
+        Me.mnuProcessSpy.Name = "mnuProcessSpy"
+        Me.mnuProcessSpy.Text = "&Process Spy"
+        '
         'frmMain
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -86,4 +92,5 @@ Partial Class frmMain
     Friend WithEvents mnuIPSpy As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuNetSpy As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuWindowSpy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuProcessSpy As System.Windows.Forms.ToolStripMenuItem
 End Class

@@ -24,4 +24,9 @@ Public Class frmMain
         Dim frm As New frmWindowSpy(Nothing)
         frm.Show(Me)
     End Sub
+
+    Private Sub mnuProcessSpy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProcessSpy.Click
+        Dim frm As New frmProcessSpy
+        frm.Show(Me)
+    End Sub
 End Class

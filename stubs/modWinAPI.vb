@@ -289,7 +289,7 @@ Friend Module modWinAPI
     Friend Function GetWindowThreadProcessId(ByVal hWnd As IntPtr, ByRef lpdwProcessId As Integer) As Integer
         Dim ctl As Control = Window(hWnd)
         If ctl Is Nothing Then Return 0
-        lpdwProcessId = Process.GetCurrentProcess.Id
+        lpdwProcessId = System.Diagnostics.Process.GetCurrentProcess.Id
         Return CInt(ctl.Invoke(New Func(Of Integer)(AddressOf gettid)))
     End Function
 

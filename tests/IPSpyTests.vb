@@ -11,16 +11,6 @@ Public Class IPSpyTests
         CloseAll()
     End Sub
 
-    ''' <summary>Selects the tab that holds the button, as a user must, and clicks it.</summary>
-    Private Sub Click(ByVal button As Button)
-        Dim page As Control = button
-        Do Until TypeOf page Is TabPage
-            page = page.Parent
-        Loop
-        frm.tabIPSpy.SelectedTab = CType(page, TabPage)
-        button.PerformClick()
-    End Sub
-
     Private Sub ListenAndConnect(ByVal host As String)
         frm.txtServerHost.Text = "127.0.0.1" : frm.txtServerPort.Text = port
         Click(frm.btnServerCmd)

@@ -36,11 +36,11 @@ Module UI
     End Function
 
     ''' <summary>
-    ''' Runs the action and answers each modal dialog it opens: a message box is closed, an input
-    ''' box gets the input (Cancel when Nothing), any other dialog goes to answer. Returns the
-    ''' texts that the message and input boxes showed.
+    ''' Runs the action and answers each modal dialog it opens: a message box with the reply, an
+    ''' input box with the input (Cancel when Nothing), any other dialog goes to answer. Returns
+    ''' the texts that the message and input boxes showed.
     ''' </summary>
-    Function DialogsOf(ByVal action As Action, Optional ByVal input As String = Nothing, Optional ByVal answer As Action(Of Form) = Nothing) As List(Of String)
+    Function DialogsOf(ByVal action As Action, Optional ByVal input As String = Nothing, Optional ByVal answer As Action(Of Form) = Nothing, Optional ByVal reply As DialogResult = DialogResult.OK) As List(Of String)
         Dim texts As New List(Of String)
         Dim answered As New HashSet(Of Form)
         Dim closer As New Timer With {.Interval = 50}
@@ -49,7 +49,7 @@ Module UI
                                         answered.Add(box)
                                         If box.GetType.Name = "MessageBoxForm" Then
                                             texts.Add(CStr(box.GetType.GetField("msgbox_text", Hidden).GetValue(box)))
-                                            box.Close()
+                                            box.DialogResult = reply
                                         ElseIf box.GetType Is GetType(Form) Then
                                             texts.Add(box.Controls.OfType(Of Label).First.Text)
                                             If input IsNot Nothing Then box.Controls.OfType(Of TextBox).First.Text = input
@@ -76,6 +76,16 @@ Module UI
                    CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(dialog), Button).PerformClick()
                End Sub
     End Function
+
+    ''' <summary>Brings forward the tabs that hold a button, as a user must, and clicks it.</summary>
+    Sub Click(ByVal button As Button)
+        Dim holder As Control = button
+        Do While holder IsNot Nothing
+            If TypeOf holder Is TabPage Then CType(holder.Parent, TabControl).SelectedTab = CType(holder, TabPage)
+            holder = holder.Parent
+        Loop
+        button.PerformClick()
+    End Sub
 
     ''' <summary>Raises a control's protected event method, such as OnKeyUp, as input would.</summary>
     Sub Raise(ByVal target As Object, ByVal method As String, ByVal e As EventArgs)

@@ -132,10 +132,12 @@ Public Class WindowSpyTests
         Assert.Equal("00000000", values("Parent"))
         Assert.Equal("True", values("Visible"))
         Assert.EndsWith(main.Width & " x " & main.Height, values("Rectangle"))
-        Assert.Equal(FormatHandle(Process.GetCurrentProcess.Id), props.linkProcessId.Text)
+        Assert.Equal(FormatHandle(Diagnostics.Process.GetCurrentProcess.Id), props.linkProcessId.Text)
         Raise(props.linkProcessId, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(props.linkProcessId.Links(0)))
         Dim processProps As frmProcessProps = Application.OpenForms.OfType(Of frmProcessProps).Single
-        Assert.EndsWith(FormatHandle(Process.GetCurrentProcess.Id), processProps.Text)
+        Assert.EndsWith(FormatHandle(Diagnostics.Process.GetCurrentProcess.Id), processProps.Text)
+        Raise(props.linkThreadId, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(props.linkThreadId.Links(0)))
+        Assert.Equal(props.linkThreadId.Text, Application.OpenForms.OfType(Of frmThreadProps).Single.linkThreadId.Text)
     End Sub
 
     <Fact>
