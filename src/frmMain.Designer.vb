@@ -29,12 +29,13 @@ Partial Class frmMain
         Me.mnuNetSpy = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuWindowSpy = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuProcessSpy = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuWMISpy = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuMain.SuspendLayout()
         Me.SuspendLayout()
         '
         'mnuMain
         '
-        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuWindowSpy, Me.mnuProcessSpy, Me.mnuNetSpy, Me.mnuPacketSpy, Me.mnuIPSpy, Me.mnuTraceRoute})
+        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuWindowSpy, Me.mnuProcessSpy, Me.mnuNetSpy, Me.mnuPacketSpy, Me.mnuIPSpy, Me.mnuTraceRoute, Me.mnuWMISpy})
         Me.mnuMain.Location = New System.Drawing.Point(0, 0)
         Me.mnuMain.Name = "mnuMain"
         Me.mnuMain.Size = New System.Drawing.Size(600, 24)
@@ -70,6 +71,11 @@ Partial Class frmMain
         Me.mnuProcessSpy.Name = "mnuProcessSpy"
         Me.mnuProcessSpy.Text = "&Process Spy"
         '
+        'mnuWMISpy
+        '
+        Me.mnuWMISpy.Name = "mnuWMISpy"
+        Me.mnuWMISpy.Text = "W&MI Spy"
+        '
         'frmMain
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -93,4 +99,5 @@ Partial Class frmMain
     Friend WithEvents mnuNetSpy As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuWindowSpy As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuProcessSpy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuWMISpy As System.Windows.Forms.ToolStripMenuItem
 End Class

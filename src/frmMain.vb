@@ -29,4 +29,9 @@ Public Class frmMain
         Dim frm As New frmProcessSpy
         frm.Show(Me)
     End Sub
+
+    Private Sub mnuWMISpy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWMISpy.Click
+        Dim frm As New frmWMISpy
+        frm.Show(Me)
+    End Sub
 End Class
