@@ -497,7 +497,7 @@ Public Class frmDOMSpy
                     Dim html As New clsHTMLStyles(tvSpy.SelectedNode.Tag)
                     For Each style As String In html.Styles
                         With lvStyles.Items.Add(style)
-                            .SubItems.Add(html.Item(style))
+                            .SubItems.Add(html.Style(style))
                         End With
                     Next
                 End If
@@ -572,6 +572,55 @@ Public Class frmDOMSpy
                     lvAttribs.SelectedItems(0).Text _
                 ).Value = ""
                 lvAttribs.SelectedItems(0).SubItems(1).Text = ""
+            Catch ex As Exception
+                MessageBox.Show( _
+                    "Error: " + ex.Message, Application.ProductName, _
+                    MessageBoxButtons.OK, MessageBoxIcon.Error _
+                )
+            End Try
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Shows an edit box for a style
+    ''' </summary>
+    Private Sub lvStyles_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        If lvStyles.SelectedItems.Count > 0 Then
+            Dim edit As New clsEditDialog( _
+                Me _
+            )
+            edit.InputText = lvStyles.SelectedItems(0).SubItems(1).Text
+            edit.Show( _
+                "Edit style '" + lvStyles.SelectedItems(0).Text + "'" _
+            )
+            If edit.Aborted = False Then
+                If tvSpy.SelectedNode IsNot Nothing AndAlso _
+                tvSpy.SelectedNode.Tag IsNot Nothing Then
+                    Try
+                        ' Writes the element's style first; the list cell changes only if that
+                        ' succeeds.
+                        Dim html As New clsHTMLStyles(tvSpy.SelectedNode.Tag)
+                        html(lvStyles.SelectedItems(0).Text) = edit.OutputText
+                        lvStyles.SelectedItems(0).SubItems(1).Text = edit.OutputText
+                    Catch ex As Exception
+                        MessageBox.Show( _
+                            "Error: " + ex.Message, Application.ProductName, _
+                            MessageBoxButtons.OK, MessageBoxIcon.Error _
+                        )
+                    End Try
+                End If
+            End If
+        End If
+    End Sub
+
+    Private Sub lvStyles_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+        If e.KeyCode = Keys.Delete And _
+        lvStyles.SelectedItems.Count > 0 Then
+            Try
+                ' Delete empties the style's value on the element.
+                Dim html As New clsHTMLStyles(tvSpy.SelectedNode.Tag)
+                html(lvStyles.SelectedItems(0).Text) = ""
+                lvStyles.SelectedItems(0).SubItems(1).Text = ""
             Catch ex As Exception
                 MessageBox.Show( _
                     "Error: " + ex.Message, Application.ProductName, _

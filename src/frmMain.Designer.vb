@@ -30,15 +30,16 @@ Partial Class frmMain
         Me.mnuWindowSpy = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuProcessSpy = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuWMISpy = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuDOMSpy = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuMain.SuspendLayout()
         Me.SuspendLayout()
         '
         'mnuMain
         '
-        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuWindowSpy, Me.mnuProcessSpy, Me.mnuNetSpy, Me.mnuPacketSpy, Me.mnuIPSpy, Me.mnuTraceRoute, Me.mnuWMISpy})
+        Me.mnuMain.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuWindowSpy, Me.mnuProcessSpy, Me.mnuNetSpy, Me.mnuPacketSpy, Me.mnuIPSpy, Me.mnuTraceRoute, Me.mnuDOMSpy, Me.mnuWMISpy})
         Me.mnuMain.Location = New System.Drawing.Point(0, 0)
         Me.mnuMain.Name = "mnuMain"
-        Me.mnuMain.Size = New System.Drawing.Size(600, 24)
+        Me.mnuMain.Size = New System.Drawing.Size(760, 24)
         Me.mnuMain.TabIndex = 0
         '
         'mnuTraceRoute
@@ -76,11 +77,16 @@ Partial Class frmMain
         Me.mnuWMISpy.Name = "mnuWMISpy"
         Me.mnuWMISpy.Text = "W&MI Spy"
         '
+        'mnuDOMSpy
+        '
+        Me.mnuDOMSpy.Name = "mnuDOMSpy"
+        Me.mnuDOMSpy.Text = "&DOM Spy"
+        '
         'frmMain
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(600, 60)
+        Me.ClientSize = New System.Drawing.Size(760, 60)
         Me.Controls.Add(Me.mnuMain)
         Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.MainMenuStrip = Me.mnuMain
@@ -100,4 +106,5 @@ Partial Class frmMain
     Friend WithEvents mnuWindowSpy As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuProcessSpy As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuWMISpy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDOMSpy As System.Windows.Forms.ToolStripMenuItem
 End Class

@@ -34,4 +34,9 @@ Public Class frmMain
         Dim frm As New frmWMISpy
         frm.Show(Me)
     End Sub
+
+    Private Sub mnuDOMSpy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDOMSpy.Click
+        Dim frm As New frmDOMSpy
+        frm.Show(Me)
+    End Sub
 End Class

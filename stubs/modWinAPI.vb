@@ -198,6 +198,12 @@ Friend Module modWinAPI
         Return buffer.Length
     End Function
 
+    ''' <summary>Calls Mono's own native window layer (System.Windows.Forms.XplatUI).</summary>
+    Private Function XplatUI(ByVal method As String, ByVal types As Type(), ByVal args As Object()) As Object
+        Dim layer As Type = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUI")
+        Return layer.GetMethod(method, BindingFlags.Static Or BindingFlags.NonPublic, Nothing, types, Nothing).Invoke(Nothing, args)
+    End Function
+
     Private Function HandleOf(ByVal ctl As Control) As IntPtr
         Return If(ctl Is Nothing, IntPtr.Zero, ctl.Handle)
     End Function
@@ -239,12 +245,10 @@ Friend Module modWinAPI
         Return If(ctl Is Nothing, IntPtr.Zero, HandleOf(ctl.Parent))
     End Function
 
+    ''' <summary>Moves the native window only, as the API does; the control keeps its place in WinForms.</summary>
     Friend Function SetParent(ByVal hWndChild As IntPtr, ByVal hWndNewParent As IntPtr) As IntPtr
-        Dim ctl As Control = Window(hWndChild)
-        If ctl Is Nothing Then Return IntPtr.Zero
-        Dim previous As IntPtr = HandleOf(ctl.Parent)
-        ctl.Parent = Window(hWndNewParent)
-        Return previous
+        If Window(hWndChild) Is Nothing Then Return IntPtr.Zero
+        Return CType(XplatUI("SetParent", {GetType(IntPtr), GetType(IntPtr)}, {hWndChild, hWndNewParent}), IntPtr)
     End Function
 
     Friend Function GetWindowText(ByVal hWnd As IntPtr, ByVal lpString As StringBuilder, ByVal nMaxCount As Integer) As Integer
@@ -345,7 +349,7 @@ Friend Module modWinAPI
                 If text IsNot Nothing Then text.Paste()
             Case Else
                 Dim args As Object() = {Message.Create(hWnd, Msg, wParam, lParam)}
-                GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethod("SendMessage", BindingFlags.Static Or BindingFlags.NonPublic, Nothing, {GetType(Message).MakeByRefType}, Nothing).Invoke(Nothing, args)
+                XplatUI("SendMessage", {GetType(Message).MakeByRefType}, args)
                 Return CType(args(0), Message).Result
         End Select
         Return IntPtr.Zero
