@@ -82,7 +82,7 @@ Public Class frmNetStats
 
 #Region "Win32 API Calls"
 
-    'IP Helper statistics functions
+    'IP Helper statistics functions: declared in modWinAPI
 
     'Should Receive Success from API Calls
     Private Const ERROR_SUCCESS As Integer = 0
