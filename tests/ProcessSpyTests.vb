@@ -56,6 +56,8 @@ Public Class ProcessSpyTests
         Assert.Equal("1", props.lblThreads2.Text)
         Assert.True(props.lvModules.Items.Count > 0)
         Assert.EndsWith(" bytes", props.lblWorkingSet2.Text)
+        Raise(props.linkProcessId, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(props.linkProcessId.Links(0)))
+        Assert.Equal(child.Id.ToString, Application.OpenForms.OfType(Of frmProcessSpy).Last.tvSpy.SelectedNode.Name)
 
         props.cboPriority.Text = "Below Normal"
         Click(props.btnApply)

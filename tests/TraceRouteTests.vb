@@ -27,6 +27,9 @@ Public Class TraceRouteTests
         Assert.Equal("127.0.0.1", hop.SubItems(1).Text)
         Assert.EndsWith(" ms", hop.SubItems(3).Text)
         Assert.True(frm.btnTraceRoute.Enabled)
+        hop.Selected = True
+        frm.mnuPopupCopy.PerformClick()
+        Assert.Equal(String.Join(vbTab, hop.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text)), Clipboard.GetText)
     End Sub
 
     <Fact>

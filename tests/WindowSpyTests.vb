@@ -65,6 +65,9 @@ Public Class WindowSpyTests
         Assert.False(trace.Visible)
         spy.mnuShowWindow.PerformClick()
         Assert.True(trace.Visible)
+        spy.mnuHideWindow.PerformClick()
+        spy.mnuRestoreWindow.PerformClick()
+        Assert.True(trace.Visible)
         spy.mnuDisableWindow.PerformClick()
         Assert.False(trace.Enabled)
         spy.mnuEnableWindow.PerformClick()
@@ -107,6 +110,15 @@ Public Class WindowSpyTests
     End Sub
 
     <Fact>
+    Public Sub ProcessSpyOpensAtTheWindow()
+        Dim spy As frmWindowSpy = OpenSpy()
+        SelectWindow(spy, main)
+        spy.mnuProcessSpy.PerformClick()
+        Dim processes As frmProcessSpy = Application.OpenForms.OfType(Of frmProcessSpy).Single
+        Assert.Equal(main.Handle.ToInt32.ToString, processes.tvSpy.SelectedNode.Name)
+    End Sub
+
+    <Fact>
     Public Sub MenuSpyShowsTheMainMenu()
         Dim spy As frmWindowSpy = OpenSpy()
         SelectWindow(spy, main)
@@ -144,6 +156,8 @@ Public Class WindowSpyTests
     Public Sub EditDialogCutsCopiesAndPastesThroughMessages()
         Dim dialog As New clsEditDialog(main) With {.InputText = "hello world"}
         Dim edit As frmEditDialog = Nothing
+        Dim found As List(Of String) = Nothing
+        Dim positions As New List(Of String)
         DialogsOf(Sub() dialog.Show("Edit"), answer:=Sub(box)
                                                            edit = CType(box, frmEditDialog)
                                                            edit.txtEdit.Select(0, 6)
@@ -154,8 +168,20 @@ Public Class WindowSpyTests
                                                            edit.btnCopy.PerformClick()
                                                            edit.txtEdit.Select(edit.txtEdit.TextLength, 0)
                                                            edit.btnPaste.PerformClick()
+                                                           For Each caret As Integer In {3, 5}
+                                                               edit.txtEdit.Select(caret, 0)
+                                                               Raise(edit.txtEdit, "OnKeyUp", New KeyEventArgs(Keys.Right))
+                                                               positions.Add(edit.lblInfo.Text)
+                                                           Next
+                                                           edit.txtEdit.Select(0, 0)
+                                                           found = DialogsOf(Sub() edit.btnFind.PerformClick(), "hello")
+                                                           Assert.Equal(5, edit.txtEdit.SelectionStart)
                                                            edit.btnSave.PerformClick()
                                                        End Sub)
+        ' Mono's TextBox counts lines from 1 where .NET counts from 0, so only the move is checked.
+        Dim columns As Integer() = positions.Select(Function(p) CInt(Text.RegularExpressions.Regex.Match(p, "^   Ln \d+, Col (\d+)$").Groups(1).Value)).ToArray
+        Assert.Equal(2, columns(1) - columns(0))
+        Assert.Equal({"Enter the text to find:"}, found)
         Assert.Equal("worldhello world", dialog.OutputText)
         Assert.False(dialog.Aborted)
     End Sub
