@@ -33,10 +33,6 @@ Public Class DOMSpyTests
         Return AllNodes(frm.tvSpy.Nodes).First(Function(n) n.Text.StartsWith(label))
     End Function
 
-    Private Shared Function AllNodes(ByVal nodes As TreeNodeCollection) As IEnumerable(Of TreeNode)
-        Return nodes.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(AllNodes(n.Nodes)))
-    End Function
-
     Private Shared Function Labels(ByVal node As TreeNode) As String()
         Return node.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray
     End Function

@@ -15,10 +15,6 @@ Public Class ProcessSpyTests
         Return OpenFromMenu(Of frmProcessSpy)(main.mnuProcessSpy)
     End Function
 
-    Private Shared Function AllNodes(ByVal nodes As TreeNodeCollection) As IEnumerable(Of TreeNode)
-        Return nodes.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(AllNodes(n.Nodes)))
-    End Function
-
     ''' <summary>Opens the properties of the child process from its node in Process Spy.</summary>
     Private Function ChildProperties(ByVal spy As frmProcessSpy) As frmProcessProps
         spy.tvSpy.SelectedNode = spy.tvSpy.Nodes(child.Id.ToString)

@@ -77,6 +77,11 @@ Module UI
                End Sub
     End Function
 
+    ''' <summary>Every node of a tree, each before its children.</summary>
+    Function AllNodes(ByVal nodes As TreeNodeCollection) As IEnumerable(Of TreeNode)
+        Return nodes.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(AllNodes(n.Nodes)))
+    End Function
+
     ''' <summary>Brings forward the tabs that hold a button, as a user must, and clicks it.</summary>
     Sub Click(ByVal button As Button)
         Dim holder As Control = button

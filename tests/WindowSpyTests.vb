@@ -28,10 +28,6 @@ Public Class WindowSpyTests
         Return CType(GetType(Form).GetField("window_state", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(frm), FormWindowState)
     End Function
 
-    Private Shared Function AllNodes(ByVal nodes As TreeNodeCollection) As IEnumerable(Of TreeNode)
-        Return nodes.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(AllNodes(n.Nodes)))
-    End Function
-
     <Fact>
     Public Sub ListsTheProgramsWindowsWithCounts()
         Dim spy As frmWindowSpy = OpenSpy()
