@@ -216,6 +216,11 @@ Public Class frmAdvanced
             _intTotal.ToString("###,##0") & " windows found"
     End Sub
 
+    Private Sub frmAdvanced_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        ' Dispose empties imglstSpy first; the tree must not ask it for state images after that.
+        tvSpy.StateImageList = Nothing
+    End Sub
+
     Private Sub frmAdvanced_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' Status strip tooltips are turned off only while the form is maximized.
         ssMain.ShowItemToolTips = (Me.WindowState <> FormWindowState.Maximized)

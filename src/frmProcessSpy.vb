@@ -261,6 +261,12 @@ Public Class frmProcessSpy
                          _intWindowCount.ToString("###,##0") & " windows"
     End Sub
 
+    Private Sub frmProcessSpy_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) _
+    Handles Me.FormClosed
+        ' Dispose empties imglstSpy first; the tree must not ask it for state images after that.
+        tvSpy.StateImageList = Nothing
+    End Sub
+
     Private Sub frmProcessSpy_Resize(ByVal sender As Object, ByVal e As System.EventArgs) _
     Handles Me.Resize
         ssMain.ShowItemToolTips = (Me.WindowState <> FormWindowState.Maximized)

@@ -176,6 +176,11 @@ Public Class frmWindowSpy
         Me.lblStatus.Text = _intTopLevel.ToString("###,##0") & " top level windows out of " & _intTotal.ToString("###,##0") & " windows found"
     End Sub
 
+    Private Sub frmWindowSpy_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' Dispose empties imglstSpy first; the tree must not ask it for state images after that.
+        tvSpy.StateImageList = Nothing
+    End Sub
+
     Private Sub frmWindowSpy_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Me.ssMain.ShowItemToolTips = Not (Me.WindowState = FormWindowState.Maximized)
     End Sub
@@ -196,6 +201,15 @@ Public Class frmWindowSpy
             ' Passing Nothing as the event args tells lblFind_Click to repeat the last search
             ' without asking.
             lblFind_Click(sender, Nothing)
+        End If
+    End Sub
+
+    Private Sub tvSpy_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tvSpy.MouseDown
+        ' Mono opens the popup before NodeMouseClick, so the right-clicked node is selected here
+        ' first; the popup handlers then read it.
+        Dim tNode As TreeNode = tvSpy.GetNodeAt(e.Location)
+        If (e.Button = MouseButtons.Right AndAlso tNode IsNot Nothing) Then
+            tvSpy.SelectedNode = tNode
         End If
     End Sub
 

@@ -305,7 +305,15 @@ Friend Module modWinAPI
         Return True
     End Function
 
-    ''' <summary>SW_HIDE (0) and SW_SHOW (5) set the visibility; the others also set a form's state.</summary>
+    ''' <summary>A form's bounds from before SW_MAXIMIZE or SW_MINIMIZE, until SW_NORMAL or SW_RESTORE.</summary>
+    Private ReadOnly _normalBounds As New Dictionary(Of Form, Rectangle)
+
+    ''' <summary>
+    ''' SW_HIDE (0) and SW_SHOW (5) set the visibility; the others also set a form's state. Mono
+    ''' reads a form that the window manager maximized back as Normal and so leaves it maximized:
+    ''' SW_NORMAL (1) and SW_RESTORE (9) show it anew, which drops the window manager's state,
+    ''' and give it its bounds from before.
+    ''' </summary>
     Friend Function ShowWindow(ByVal hWnd As IntPtr, ByVal nCmdShow As Integer) As Boolean
         Dim ctl As Control = Window(hWnd)
         If ctl Is Nothing Then Return False
@@ -313,8 +321,17 @@ Friend Module modWinAPI
         ctl.Visible = nCmdShow <> 0
         Dim frm As Form = TryCast(ctl, Form)
         If frm IsNot Nothing Then
+            If (nCmdShow = 3 OrElse nCmdShow = 6) AndAlso Not _normalBounds.ContainsKey(frm) Then _normalBounds(frm) = frm.Bounds
             Select Case nCmdShow
-                Case 1, 9 : frm.WindowState = FormWindowState.Normal
+                Case 1, 9
+                    frm.WindowState = FormWindowState.Normal
+                    Dim bounds As Rectangle
+                    If _normalBounds.TryGetValue(frm, bounds) Then
+                        _normalBounds.Remove(frm)
+                        frm.Visible = False
+                        frm.Visible = True
+                        frm.Bounds = bounds
+                    End If
                 Case 3 : frm.WindowState = FormWindowState.Maximized
                 Case 6 : frm.WindowState = FormWindowState.Minimized
             End Select

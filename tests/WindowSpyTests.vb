@@ -83,6 +83,53 @@ Public Class WindowSpyTests
     End Sub
 
     <Fact>
+    Public Sub NormalGivesAMaximizedWindowItsEarlierSize()
+        Dim trace As frmTraceRoute = OpenFromMenu(Of frmTraceRoute)(main.mnuTraceRoute)
+        Dim earlier As Rectangle = trace.Bounds
+        Dim spy As frmWindowSpy = OpenSpy()
+        SelectWindow(spy, trace)
+        spy.mnuMaximized.PerformClick()
+        ' Under Xvfb no window manager fills the screen, so the test does as one would.
+        trace.Bounds = Screen.PrimaryScreen.Bounds
+        spy.mnuNormal.PerformClick()
+        Assert.True(WaitFor(Function() trace.Bounds = earlier, 5))
+    End Sub
+
+    <Fact>
+    Public Sub RightClickSelectsTheNodeBeforeThePopupReadsIt()
+        Dim trace As frmTraceRoute = OpenFromMenu(Of frmTraceRoute)(main.mnuTraceRoute)
+        Dim spy As frmWindowSpy = OpenSpy()
+        Dim mainNode As TreeNode = spy.tvSpy.Nodes(main.Handle.ToInt32.ToString)
+        SelectWindow(spy, trace)
+        spy.menuPopup.Show(spy.tvSpy, Point.Empty)
+        spy.menuPopup.Close()
+        Assert.False(spy.mnuMenuSpy.Enabled)
+        ' Mono opens the popup on the right button's release, before NodeMouseClick.
+        Dim at As Point = New Point(mainNode.Bounds.X + 2, mainNode.Bounds.Y + 2)
+        Raise(spy.tvSpy, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, at.X, at.Y, 0))
+        spy.menuPopup.Show(spy.tvSpy, at)
+        Assert.Same(mainNode, spy.tvSpy.SelectedNode)
+        Assert.True(spy.mnuMenuSpy.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub ClosingTheSpiesLeavesTheProgramRunning()
+        Dim spy As frmWindowSpy = OpenSpy()
+        Dim processes As frmProcessSpy = OpenFromMenu(Of frmProcessSpy)(main.mnuProcessSpy)
+        For Each tree As TreeView In {spy.tvSpy, processes.tvSpy}
+            Dim frm As Form = tree.FindForm
+            frm.Activate()
+            tree.Focus()
+            WaitFor(Function() tree.Focused, 5)
+            tree.SelectedNode = tree.Nodes(0)
+            frm.Close()
+            WaitFor(Function() False, 1)
+            Assert.True(frm.IsDisposed)
+            Assert.True(main.Visible AndAlso Not main.IsDisposed)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub ClickPressesAButton()
         Dim ipSpy As frmIPSpy = OpenFromMenu(Of frmIPSpy)(main.mnuIPSpy)
         Dim spy As frmWindowSpy = OpenSpy()
