@@ -7,8 +7,9 @@ Public Class frmEditDialog
 
     Private Sub _updateInfo()
         'Called to update infos about current pos in status bar
-        Dim iLine As Integer = Me.txtEdit.GetLineFromCharIndex(Me.txtEdit.SelectionStart) + 1
-        Dim iCol As Integer = Me.txtEdit.SelectionStart - Me.txtEdit.GetFirstCharIndexFromLine(iLine - 1) + 1
+        Dim strBefore As String = Me.txtEdit.Text.Substring(0, Me.txtEdit.SelectionStart)
+        Dim iLine As Integer = strBefore.Split(ControlChars.Lf).Length
+        Dim iCol As Integer = strBefore.Length - strBefore.LastIndexOf(ControlChars.Lf)
         Me.lblInfo.Text = "   Ln " + iLine.ToString + ", Col " + iCol.ToString
     End Sub
 

@@ -49,26 +49,27 @@ Namespace Global.System.Windows.Forms
             End Set
         End Property
 
-        ''' <summary>The text of a file: or http: URL; other hosts than this machine are not reached.</summary>
+        ''' <summary>
+        ''' The text of a file: or http: URL, or a page that tells why it can't be read; other hosts
+        ''' than this machine are not reached.
+        ''' </summary>
         Friend Shared Function _read(ByVal url As Uri) As String
-            If url.IsFile Then Return IO.File.ReadAllText(url.LocalPath)
-            If Not url.IsLoopback Then Throw New WebException("Only pages on this machine can be loaded here.")
-            Using client As New WebClient
-                Return client.DownloadString(url)
-            End Using
+            Try
+                If url.IsFile Then Return IO.File.ReadAllText(url.LocalPath)
+                If Not url.IsLoopback Then Throw New WebException("Only pages on this machine can be loaded here.")
+                Using client As New WebClient
+                    Return client.DownloadString(url)
+                End Using
+            Catch ex As Exception
+                Return "<html><body><p>" & HtmlEntity.Entitize(ex.Message) & "</p></body></html>"
+            End Try
         End Function
 
         Private Sub _load(ByVal url As Uri, ByVal source As Func(Of String))
             _ReadyState = WebBrowserReadyState.Loading
             RaiseEvent Navigating(Me, New WebBrowserNavigatingEventArgs(url, ""))
             BeginInvoke(New Action(Sub()
-                                       Dim html As String
-                                       Try
-                                           html = source()
-                                       Catch ex As Exception
-                                           html = "<html><body><p>" & HtmlEntity.Entitize(ex.Message) & "</p></body></html>"
-                                       End Try
-                                       _document = New HtmlDocument(New DomDocument(html, url), Me)
+                                       _document = New HtmlDocument(New DomDocument(source(), url), Me)
                                        _layout()
                                        _ReadyState = WebBrowserReadyState.Complete
                                        RaiseEvent DocumentCompleted(Me, New WebBrowserDocumentCompletedEventArgs(url))
@@ -95,7 +96,7 @@ Namespace Global.System.Windows.Forms
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             MyBase.OnPaint(e)
             For Each line As KeyValuePair(Of Rectangle, DomElement) In _lines
-                TextRenderer.DrawText(e.Graphics, line.Value.OwnText, Font, line.Key, ForeColor, TextFormatFlags.SingleLine Or TextFormatFlags.EndEllipsis)
+                TextRenderer.DrawText(e.Graphics, line.Value.OwnText, Font, line.Key, ForeColor, TextFormatFlags.SingleLine Or TextFormatFlags.EndEllipsis Or TextFormatFlags.NoPrefix)
             Next
         End Sub
 

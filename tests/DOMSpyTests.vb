@@ -72,6 +72,16 @@ Public Class DOMSpyTests
     End Sub
 
     <Fact>
+    Public Sub AFrameThatCannotBeReadShowsItsErrorAndThePageLoads()
+        File.WriteAllText(page, "<html><body><iframe src=""no-such-frame.html""></iframe></body></html>")
+        Dim frame As TreeNode = Load().Nodes(0).Nodes(0).Nodes(0)
+        Assert.Equal("<iframe src=""no-such-frame.html"">", frame.Text)
+        frm.lblExpose.PerformClick()
+        Assert.Contains(AllNodes(frame.Nodes), Function(n) n.Text.StartsWith("<p>") AndAlso n.Text.Contains("no-such-frame.html"))
+        Assert.True(WaitFor(Function() frm.lblStatus.Text = "Loading complete.", 6))
+    End Sub
+
+    <Fact>
     Public Sub AttributesAndStylesAreListedAndEdited()
         Load()
         Dim heading As TreeNode = NodeOf("<h1")

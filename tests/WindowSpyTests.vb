@@ -200,7 +200,6 @@ Public Class WindowSpyTests
         Dim dialog As New clsEditDialog(main) With {.InputText = "hello world"}
         Dim edit As frmEditDialog = Nothing
         Dim found As List(Of String) = Nothing
-        Dim positions As New List(Of String)
         DialogsOf(Sub() dialog.Show("Edit"), answer:=Sub(box)
                                                            edit = CType(box, frmEditDialog)
                                                            edit.txtEdit.Select(0, 6)
@@ -211,21 +210,29 @@ Public Class WindowSpyTests
                                                            edit.btnCopy.PerformClick()
                                                            edit.txtEdit.Select(edit.txtEdit.TextLength, 0)
                                                            edit.btnPaste.PerformClick()
-                                                           For Each caret As Integer In {3, 5}
-                                                               edit.txtEdit.Select(caret, 0)
-                                                               Raise(edit.txtEdit, "OnKeyUp", New KeyEventArgs(Keys.Right))
-                                                               positions.Add(edit.lblInfo.Text)
-                                                           Next
                                                            edit.txtEdit.Select(0, 0)
                                                            found = DialogsOf(Sub() edit.btnFind.PerformClick(), "hello")
                                                            Assert.Equal(5, edit.txtEdit.SelectionStart)
                                                            edit.btnSave.PerformClick()
                                                        End Sub)
-        ' Mono's TextBox counts lines from 1 where .NET counts from 0, so only the move is checked.
-        Dim columns As Integer() = positions.Select(Function(p) CInt(Text.RegularExpressions.Regex.Match(p, "^   Ln \d+, Col (\d+)$").Groups(1).Value)).ToArray
-        Assert.Equal(2, columns(1) - columns(0))
         Assert.Equal({"Enter the text to find:"}, found)
         Assert.Equal("worldhello world", dialog.OutputText)
         Assert.False(dialog.Aborted)
+    End Sub
+
+    <Fact>
+    Public Sub EditDialogShowsTheCaretsLineAndColumn()
+        Dim dialog As New clsEditDialog(main) With {.InputText = "first line" & vbCrLf & "second line"}
+        Dim positions As New List(Of String)
+        DialogsOf(Sub() dialog.Show("Edit"), answer:=Sub(box)
+                                                           Dim edit As frmEditDialog = CType(box, frmEditDialog)
+                                                           For Each caret As Integer In {0, edit.txtEdit.Text.IndexOf("second") + 2}
+                                                               edit.txtEdit.Select(caret, 0)
+                                                               Raise(edit.txtEdit, "OnKeyUp", New KeyEventArgs(Keys.Right))
+                                                               positions.Add(edit.lblInfo.Text)
+                                                           Next
+                                                           edit.btnCancel.PerformClick()
+                                                       End Sub)
+        Assert.Equal({"   Ln 1, Col 1", "   Ln 2, Col 3"}, positions)
     End Sub
 End Class
