@@ -112,10 +112,10 @@ Public Class clsDbConn_ODBC
 
     ''' <summary>
     ''' Doubles single quotes so the value can sit inside a quoted SQL literal, e.g. O'Brien becomes
-    ''' O''Brien, and doubles percent signs. A Nothing input throws.
+    ''' O''Brien. A Nothing input throws.
     ''' </summary>
     Public Shared Function SanitizeText(strInput As String) As String
-        Return strInput.Replace("'", "''").Replace("%", "%%")
+        Return strInput.Replace("'", "''")
     End Function
 
     ''' <summary>

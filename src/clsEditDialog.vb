@@ -17,6 +17,7 @@ Public Class clsEditDialog
         ' Modal call: Show returns only after the dialog closes, with thisHost as its owner
         ' window.
         EditDialog.ShowDialog(thisHost)
+        EditDialog.Dispose()
         EditDialog = Nothing
     End Sub
 End Class

@@ -56,7 +56,9 @@ Public Class clsHTMLStyles
             ' 12"x becomes "12""x".
             _scriptingObj.AddCode("function setStyle() elementObj.style." & styleName & " = """ & Replace(value, """", """""") & """ end function")
             _scriptingObj.Eval("setStyle()")
+            ' Reset drops the added code and objects, so the element is added again for the next call.
             _scriptingObj.Reset()
+            _scriptingObj.AddObject("elementObj", _htmlElement, True)
         End Set
         Get
             ' Reads evaluate the property expression directly, so no code has to be added first.

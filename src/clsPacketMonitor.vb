@@ -401,10 +401,11 @@ Public Class clsPacketMonitor
                 m_Monitor.IOControl(SIO_RCVALL, BitConverter.GetBytes(1), Nothing)
 
                 ' Only one receive is outstanding at a time. OnReceive posts the next one after
-                ' each packet.
-                m_Monitor.BeginReceive(m_Buffer, 0, m_Buffer.Length, SocketFlags.None, New AsyncCallback(AddressOf OnReceive), Nothing)
+                ' each packet, on the socket it was given.
+                m_Monitor.BeginReceive(m_Buffer, 0, m_Buffer.Length, SocketFlags.None, New AsyncCallback(AddressOf OnReceive), m_Monitor)
             Catch e As Exception
-                ' Cleared so a later Start can try again.
+                ' Closed and cleared so a later Start can try again.
+                If m_Monitor IsNot Nothing Then m_Monitor.Close()
                 m_Monitor = Nothing
                 Throw New SocketException()
             End Try
@@ -424,13 +425,14 @@ Public Class clsPacketMonitor
 
     ''' <summary>
     ''' A failure in EndReceive or in posting the next receive stops capture, which also ends the
-    ''' loop after Stop closes the socket. Errors while decoding or handling one packet are
-    ''' swallowed so capture continues.
+    ''' loop after Stop closes the socket. A socket that Stop already replaced only ends its own
+    ''' loop. Errors while decoding or handling one packet are swallowed so capture continues.
     ''' </summary>
     Private Sub OnReceive(ar As IAsyncResult)
+        Dim sock As Socket = CType(ar.AsyncState, Socket)
         Try
             Dim bytes As Integer
-            bytes = m_Monitor.EndReceive(ar)
+            bytes = sock.EndReceive(ar)
 
             Try
                 If Not m_Monitor Is Nothing Then
@@ -442,9 +444,9 @@ Public Class clsPacketMonitor
             Catch
             End Try
 
-            m_Monitor.BeginReceive(Buffer, 0, Buffer.Length, SocketFlags.None, New AsyncCallback(AddressOf OnReceive), Nothing)
+            sock.BeginReceive(Buffer, 0, Buffer.Length, SocketFlags.None, New AsyncCallback(AddressOf OnReceive), sock)
         Catch
-            [Stop]()
+            If sock Is m_Monitor Then [Stop]()
         End Try
     End Sub
 

@@ -98,10 +98,10 @@ Public Class clsSqlClient
     End Function
 
     ''' <summary>
-    ''' For example, "it's 50%" becomes "it''s 50%%". Nothing as input throws.
+    ''' For example, "it's 50%" becomes "it''s 50%". Nothing as input throws.
     ''' </summary>
     Public Shared Function SanitizeText(strInput As String) As String
-        Return strInput.Replace("'", "''").Replace("%", "%%")
+        Return strInput.Replace("'", "''")
     End Function
 
 #End Region

@@ -18,6 +18,7 @@ Public Class clsTcpClient
     Private callbackDataRecvStringFunc As TcpClientDataRecvStringFunc
     Private callbackDataRecvByteFunc As TcpClientDataRecvByteFunc
     Private callbackDisconnectSub As TcpClientDisconnectSub
+    Private remoteEndPointText As String                'kept while connected; a reset socket no longer tells it
     ''' <summary>
     ''' Timeouts are in milliseconds, so sends and blocking receives give up after 2 seconds.
     ''' </summary>
@@ -31,9 +32,15 @@ Public Class clsTcpClient
         thisSock.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReceiveTimeout, SOCKET_RECV_TIMEOUT)
         thisSock.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.SendTimeout, SOCKET_SEND_TIMEOUT)
         ' Connect runs before the poll thread starts, so a failed connect throws out of the
-        ' constructor and leaves no thread running.
-        thisSock.Connect(IPAddress.Parse(ip), port)
+        ' constructor, closing the socket, and leaves no thread running.
+        Try
+            thisSock.Connect(IPAddress.Parse(ip), port)
+        Catch
+            thisSock.Close()
+            Throw
+        End Try
         callbackDisconnectSub = clientDisconnectCallback
+        remoteEndPointText = thisSock.RemoteEndPoint.ToString
         Me._startPoll()
     End Sub
 
@@ -44,6 +51,7 @@ Public Class clsTcpClient
     Public Sub New(ByVal sock As Socket, Optional ByVal clientDisconnectCallback As TcpClientDisconnectSub = Nothing)
         thisSock = sock
         callbackDisconnectSub = clientDisconnectCallback
+        remoteEndPointText = thisSock.RemoteEndPoint.ToString
         Me._startPoll()
     End Sub
 
@@ -142,19 +150,20 @@ Public Class clsTcpClient
 
     Public Overrides Function ToString() As String
         If Me.Ready Then
-            Return thisSock.RemoteEndPoint.ToString
+            Return remoteEndPointText
         Else : Return MyBase.ToString
         End If
     End Function
 
     ''' <summary>
     ''' The poll thread is stopped before the socket closes, so closing here cannot fire the
-    ''' disconnect callback. Errors during teardown are swallowed and Dispose never throws.
+    ''' disconnect callback; called from the disconnect callback, the poll thread ends by itself.
+    ''' Errors during teardown are swallowed and Dispose never throws.
     ''' </summary>
     Public Sub Dispose() Implements System.IDisposable.Dispose
         Try
             If Not (pollThread Is Nothing) Then
-                pollThread.Abort()
+                If pollThread IsNot Thread.CurrentThread Then pollThread.Abort()
                 pollThread = Nothing
             End If
             Me.StopListen()
@@ -190,29 +199,33 @@ Public Class clsTcpClient
         Dim thisClient As clsTcpClient = tcpSock                        'convert to ourself
 
         Do
-            If thisClient.thisSock.Available > 0 Then                   'is there data to receive?
-                Dim byteRecv() As Byte = {}
-                ReDim byteRecv(thisClient.thisSock.Available - 1)       'size it so it can't have unread data
-                thisClient.thisSock.Receive(byteRecv)                   'read into our buffer
+            Try
+                If thisClient.thisSock.Available > 0 Then                   'is there data to receive?
+                    Dim byteRecv() As Byte = {}
+                    ReDim byteRecv(thisClient.thisSock.Available - 1)       'size it so it can't have unread data
+                    thisClient.thisSock.Receive(byteRecv)                   'read into our buffer
 
-                ' Only one callback runs per read, and the string callback is checked first.
-                If Not (thisClient.callbackDataRecvStringFunc Is Nothing) Then
-                    'convert to text string and return our reply string
-                    Dim strRet As String = thisClient.callbackDataRecvStringFunc.Invoke(System.Text.Encoding.ASCII.GetString(byteRecv))
-                    ' Nothing means no reply. An empty string sends zero bytes.
-                    If Not (strRet Is Nothing) Then
-                        Dim byteSend As Byte() = System.Text.Encoding.ASCII.GetBytes(strRet)        'convert to byte array
-                        thisClient.thisSock.Send(byteSend, 0, byteSend.Length, SocketFlags.None)    'send our reply
-                    End If
-                ElseIf Not (thisClient.callbackDataRecvByteFunc Is Nothing) Then
-                    'received a byte array, send to our callback and return an array to be sent back
-                    Dim byteRet() As Byte = thisClient.callbackDataRecvByteFunc.Invoke(byteRecv)
-                    ' The byte callback must return an array, using an empty one for no reply.
-                    If byteRet.Length > 0 Then                                                  'are we sending a reply?
-                        thisClient.thisSock.Send(byteRet, 0, byteRet.Length, SocketFlags.None)  'send our reply
+                    ' Only one callback runs per read, and the string callback is checked first.
+                    If Not (thisClient.callbackDataRecvStringFunc Is Nothing) Then
+                        'convert to text string and return our reply string
+                        Dim strRet As String = thisClient.callbackDataRecvStringFunc.Invoke(System.Text.Encoding.ASCII.GetString(byteRecv))
+                        ' Nothing means no reply. An empty string sends zero bytes.
+                        If Not (strRet Is Nothing) Then
+                            Dim byteSend As Byte() = System.Text.Encoding.ASCII.GetBytes(strRet)        'convert to byte array
+                            thisClient.thisSock.Send(byteSend, 0, byteSend.Length, SocketFlags.None)    'send our reply
+                        End If
+                    ElseIf Not (thisClient.callbackDataRecvByteFunc Is Nothing) Then
+                        'received a byte array, send to our callback and return an array to be sent back
+                        Dim byteRet() As Byte = thisClient.callbackDataRecvByteFunc.Invoke(byteRecv)
+                        ' The byte callback must return an array, using an empty one for no reply.
+                        If byteRet.Length > 0 Then                                                  'are we sending a reply?
+                            thisClient.thisSock.Send(byteRet, 0, byteRet.Length, SocketFlags.None)  'send our reply
+                        End If
                     End If
                 End If
-            End If
+            Catch ex As SocketException
+                ' A reset peer ends this read or reply; the poll thread reports the disconnect.
+            End Try
             ' The loop has no exit and ends only when StopListen aborts the thread. The 10 ms
             ' sleep keeps it from spinning.
             Thread.Sleep(LOOP_SLEEP_DELAY)

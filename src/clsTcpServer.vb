@@ -22,6 +22,8 @@ Public Class clsTcpServer
     Private thisThread As Thread                        'this server's thread
     Private callbackNewClientSub As TcpServerNewClientSub
     Private callbackDisconnectSub As TcpServerClientDisconnectSub
+    Private accepting As Boolean                        'an accept thread has not yet taken its connection
+    Private ReadOnly lock_object As New Object          'guards Clients, which the accept and poll threads change
     Private Const SOCKET_RECV_TIMEOUT As Integer = 2000
     Private Const SOCKET_SEND_TIMEOUT As Integer = 2000
     Private Const LOOP_SLEEP_DELAY As Integer = 10
@@ -75,8 +77,11 @@ Public Class clsTcpServer
         ' Collection is 1-based, so Item(Count) is the last client. It leaves the table before
         ' Dispose stops its poll thread.
         Do While Clients.Count > 0
-            Dim thisClient As clsTcpClient = Clients.Item(Clients.Count)
-            Clients.Remove(thisClient.ToString)
+            Dim thisClient As clsTcpClient
+            SyncLock lock_object
+                thisClient = Clients.Item(Clients.Count)
+                Clients.Remove(thisClient.ToString)
+            End SyncLock
             thisClient.Dispose()
         Loop
 
@@ -86,12 +91,14 @@ Public Class clsTcpServer
 
     Public Sub _threadedListener()
         Do While Me.IsListening
-            'resolve "if" statement for multiple conditions
-            If (MaxClients <= 0 OrElse Clients.Count < MaxClients) AndAlso thisListener.Pending Then
+            'resolve "if" statement for multiple conditions; one accept thread at a time, so a
+            'connection still pending after a pass does not start another
+            If (MaxClients <= 0 OrElse Clients.Count < MaxClients) AndAlso Not accepting AndAlso thisListener.Pending Then
                 Try     'create a worker thread to handle this new client while we look for more
                     Dim connThread As New Thread(AddressOf Me._threadedAccept)
                     connThread.IsBackground = True
                     connThread.Priority = ThreadPriority.AboveNormal
+                    accepting = True
                     connThread.Start()
                     connThread = Nothing
                 Catch
@@ -104,32 +111,35 @@ Public Class clsTcpServer
     Private Sub _threadedAccept()
         Try
             Dim newClient As clsTcpClient = Nothing
-            Dim lock_object As New Object
-            SyncLock lock_object
-                ' The accepted socket's remote endpoint text becomes the key. A duplicate key
-                ' throws, and the Catch below drops that client from the table.
-                newClient = New clsTcpClient(thisListener.AcceptSocket, AddressOf Me._clientDisconnectCallback)     'accept it and start listening
-            End SyncLock
-            lock_object = Nothing
+            ' The accepted socket's remote endpoint text becomes the key. A duplicate key
+            ' throws, and the Catch below drops that client from the table.
+            newClient = New clsTcpClient(thisListener.AcceptSocket, AddressOf Me._clientDisconnectCallback)     'accept it and start listening
             If Not (newClient Is Nothing) Then
-                Clients.Add(newClient, newClient.ToString)
+                SyncLock lock_object
+                    Clients.Add(newClient, newClient.ToString)
+                End SyncLock
                 If Not (callbackNewClientSub Is Nothing) Then
                     callbackNewClientSub.Invoke(newClient)
                 End If
             End If
         Catch       'sometimes this is already gone before we get to it
+        Finally
+            accepting = False
         End Try
     End Sub
 
     ''' <summary>
     ''' Runs on the client's poll thread. It removes the client by the same key used when it was
-    ''' added.
+    ''' added, if it is there, and closes it after the callback.
     ''' </summary>
     Private Sub _clientDisconnectCallback(ByVal thisClient As clsTcpClient)
-        Clients.Remove(thisClient.ToString)
+        SyncLock lock_object
+            If Clients.Contains(thisClient.ToString) Then Clients.Remove(thisClient.ToString)
+        End SyncLock
         If Not (callbackDisconnectSub Is Nothing) Then
             callbackDisconnectSub.Invoke(thisClient)
         End If
+        thisClient.Dispose()
     End Sub
 
 End Class

@@ -95,7 +95,8 @@ Public Class clsUdpClient
 
     Public Overrides Function ToString() As String
         If Me.Ready Then
-            Return thisSock.RemoteEndPoint.ToString
+            ' The socket is never connected, so the host it sends to names it.
+            Return hostEndpoint.ToString
         Else : Return MyBase.ToString
         End If
     End Function

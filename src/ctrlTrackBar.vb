@@ -30,7 +30,7 @@ Public Class ctrlTrackBar
     ''' </summary>
     <Browsable(True)> _
     <Category("Appearance")> _
-    <DefaultValue(CInt(TickStyle.BottomRight))> _
+    <DefaultValue(TickStyle.BottomRight)> _
     Public Overloads Property TickStyle() As TickStyle
         Get
             Return MyBase.TickStyle
@@ -61,9 +61,11 @@ Public Class ctrlTrackBar
         ThumbRect.Width = 10
         ThumbRect.Height = 22
 
-        ' The 22-pixel thumb starts 8 pixels above the 4-pixel track.
+        ' The 22-pixel thumb starts 8 pixels above the 4-pixel track, and sits at the value as
+        ' OnValueChanged places it (at TrackRect.X for Minimum).
         ThumbRect.Y = TrackRect.Y - 8
-        ThumbRect.X = TrackRect.X
+        Dim mod_ As Double = (Maximum - Minimum) / (Me.ClientRectangle.Width - 26)
+        ThumbRect.X = 13 + If(mod_ = 0, 0, (Value / mod_) - (Minimum / mod_)) - (ThumbRect.Width / 2)
 
         ' With no ticks the tick rectangles keep their old values; painting skips them.
         If TickStyle = Windows.Forms.TickStyle.None Then Exit Sub
@@ -84,9 +86,10 @@ Public Class ctrlTrackBar
         If VisualStyleRenderer.IsSupported = False Then Exit Sub
         ' Value units per pixel over the width left after a 13-pixel margin on each side. With
         ' Minimum 0, Maximum 100 and width 226 this is 100 / 200 = 0.5, so Value 50 puts the thumb
-        ' centre at 13 + 100 = 113 and its left edge at 108.
+        ' centre at 13 + 100 = 113 and its left edge at 108. With Maximum equal to Minimum the
+        ' thumb stays at the left.
         Dim mod_ As Double = (Maximum - Minimum) / (Me.ClientRectangle.Width - 26)
-        ThumbRect.X = 13 + (Value / mod_) - (ThumbRect.Width / 2) - (Minimum / mod_)
+        ThumbRect.X = 13 + If(mod_ = 0, 0, (Value / mod_) - (Minimum / mod_)) - (ThumbRect.Width / 2)
         Me.Invalidate()
     End Sub
 
@@ -101,6 +104,15 @@ Public Class ctrlTrackBar
             Else
                 ThumbHot = False
             End If
+            Me.Invalidate()
+        End If
+    End Sub
+
+    Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
+        MyBase.OnMouseLeave(e)
+        ' The pointer left, so a thumb drawn hot while hovered is drawn plain again.
+        If ThumbHot Then
+            ThumbHot = False
             Me.Invalidate()
         End If
     End Sub

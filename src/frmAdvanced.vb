@@ -232,7 +232,7 @@ Public Class frmAdvanced
         Dim info As TreeViewHitTestInfo = tvSpy.HitTest(tvSpy.PointToClient(Control.MousePosition))
 
         'only do a thing if the double click was on the item and not on the icon or to the side
-        If tvSpy.SelectedNode.Equals(info.Node) And tvSpy.SelectedNode.GetNodeCount(False) = 0 Then
+        If tvSpy.SelectedNode IsNot Nothing AndAlso tvSpy.SelectedNode.Equals(info.Node) AndAlso tvSpy.SelectedNode.GetNodeCount(False) = 0 Then
             mnuProperties.PerformClick()
         End If
     End Sub
@@ -240,6 +240,14 @@ Public Class frmAdvanced
     Private Sub tvSpy_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles tvSpy.KeyUp
         If e.KeyCode = Keys.F3 Then
             lblFind_Click(sender, Nothing)
+        End If
+    End Sub
+
+    Private Sub tvSpy_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tvSpy.MouseDown
+        ' The right-clicked node is selected before the popup opens; the popup handlers read it.
+        Dim tNode As TreeNode = tvSpy.GetNodeAt(e.Location)
+        If (e.Button = MouseButtons.Right AndAlso tNode IsNot Nothing) Then
+            tvSpy.SelectedNode = tNode
         End If
     End Sub
 
@@ -472,8 +480,8 @@ Public Class frmAdvanced
 
         If txtFind <> "" Then
             ' The search covers the selected node's siblings and their children after the
-            ' selection, not nodes elsewhere in the tree.
-            Dim nodeParent As TreeNode = tvSpy.SelectedNode.Parent
+            ' selection, not nodes elsewhere in the tree; with no selection, the whole tree.
+            Dim nodeParent As TreeNode = If(tvSpy.SelectedNode Is Nothing, Nothing, tvSpy.SelectedNode.Parent)
 
             _showWaitCursor(True)
             Dim nodeFound As TreeNode = _findNodeText(txtFind, nodeParent)

@@ -146,7 +146,8 @@ Public Class frmDOMSpy
                 .ContextMenuStrip = menuElement
                 .Tag = Element
             End With
-            domMap.Add(Element, nodeCurrent)
+            ' Replaces an element's earlier entry, as when a reloaded element holds a frame.
+            domMap(Element) = nodeCurrent
             elementCursor += 1
             ' Percentage of elements visited, e.g. 50 of 200 gives 25.
             prgStatus.Value = _
@@ -158,9 +159,13 @@ Public Class frmDOMSpy
             If Element.tagName = "FRAME" Or _
                 Element.tagName = "IFRAME" Then
                 ' The frame's elements are added to the count before recursing, so the bar stays
-                ' scaled. Frame contents nest under the frame's node.
-                elementCount += Element.contentWindow.document.all.length
-                _buildDOM(Element.contentWindow.document, nodeCurrent)
+                ' scaled. Frame contents nest under the frame's node. A frame whose document
+                ' cannot be read, such as one from another site, is skipped.
+                Try
+                    elementCount += Element.contentWindow.document.all.length
+                    _buildDOM(Element.contentWindow.document, nodeCurrent)
+                Catch
+                End Try
             End If
         Next
     End Sub
@@ -391,6 +396,8 @@ Public Class frmDOMSpy
         ' added here becomes Nodes(0) there.
         browserMain.Navigate(txtAddress.Text)
         tvSpy.Nodes.Clear()
+        ' A reload still loading gives way, so the new page fills the new root.
+        reloadNode = Nothing
         With tvSpy.Nodes.Add("URL: " + txtAddress.Text)
             .ContextMenuStrip = menuURL
             .Tag = txtAddress.Text
@@ -527,6 +534,14 @@ Public Class frmDOMSpy
             ' A Nothing argument tells lblFind_Click to reuse the last search term without
             ' prompting.
             lblFind_Click(sender, Nothing)
+        End If
+    End Sub
+
+    Private Sub tvSpy_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tvSpy.MouseDown
+        ' The right-clicked node is selected before its popup opens; the popup handlers read it.
+        Dim tNode As TreeNode = tvSpy.GetNodeAt(e.Location)
+        If (e.Button = MouseButtons.Right AndAlso tNode IsNot Nothing) Then
+            tvSpy.SelectedNode = tNode
         End If
     End Sub
 

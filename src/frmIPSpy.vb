@@ -202,7 +202,8 @@ Public Class frmIPSpy
             End If
             Me.lblServer.Text = "Server: Disconnect from " & thisClient.ToString
             Me.serverUpdate = Now
-            Me._tcpServerClient.Dispose()
+            ' A client that left before it was taken in never became the server's client.
+            If Me._tcpServerClient IsNot Nothing Then Me._tcpServerClient.Dispose()
             Me._tcpServerClient = Nothing
             Me._ServerDisplayText = ""
         End If
@@ -346,6 +347,9 @@ Public Class frmIPSpy
                             Me._ClientDisplayText = ipAddr.ToString & ":" & Val(Me.txtClientPort.Text)
                             Me._ClientBytesRecvCount = 0 : Me._ClientBytesSentCount = 0 : Me._ClientPacketsRecvCount = 0 : Me._ClientPacketsSentCount = 0
                             Me.lblClient.Text = Me.clientText
+                        Else
+                            ' A cancelled choice leaves no client, so the button goes back to Connect.
+                            Me.btnClientCmd_Click(Nothing, Nothing)
                         End If
                     Else
                         Me.txtClientHost.Focus()
@@ -402,6 +406,9 @@ Public Class frmIPSpy
                             Me._ClientDisplayText = ipAddr.ToString & ":" & Val(Me.txtClientPort.Text)
                             Me._ClientBytesRecvCount = 0 : Me._ClientBytesSentCount = 0 : Me._ClientPacketsRecvCount = 0 : Me._ClientPacketsSentCount = 0
                             Me.lblClient.Text = Me.clientText
+                        Else
+                            ' A cancelled choice leaves no client, so the button goes back to Connect.
+                            Me.btnClientCmd_Click(Nothing, Nothing)
                         End If
                     Else
                         Me.txtClientHost.Focus()
@@ -640,10 +647,17 @@ Public Class frmIPSpy
     Private Sub btnClientLoadFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClientLoadFile.Click
         Try
             If Me.fileOpen.ShowDialog() = DialogResult.OK AndAlso Me.fileOpen.FileName <> "" Then
-                ' Clear runs before the read, so a file that fails to read leaves the buffer
-                ' empty, and the error is not shown.
+                ' The file is read before the buffer is cleared, so one that fails to read leaves
+                ' the buffer as it was; the read error is shown.
+                Dim bytes As Byte()
+                Try
+                    bytes = File.ReadAllBytes(Me.fileOpen.FileName)
+                Catch ex As Exception
+                    MessageBox.Show("Error: " & ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return
+                End Try
                 Me._clientOut.Bytes.Clear()
-                Me._clientOut.Bytes.AddRange(File.ReadAllBytes(Me.fileOpen.FileName))
+                Me._clientOut.Bytes.AddRange(bytes)
                 Me.hexClientOut.Refresh()
                 Me.hexClientOut.VScrollBarVisible = False
                 Me.hexClientOut.VScrollBarVisible = True
@@ -671,8 +685,15 @@ Public Class frmIPSpy
     Private Sub btnServerLoadFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnServerLoadFile.Click
         Try
             If Me.fileOpen.ShowDialog() = DialogResult.OK AndAlso Me.fileOpen.FileName <> "" Then
+                Dim bytes As Byte()
+                Try
+                    bytes = File.ReadAllBytes(Me.fileOpen.FileName)
+                Catch ex As Exception
+                    MessageBox.Show("Error: " & ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return
+                End Try
                 Me._serverOut.Bytes.Clear()
-                Me._serverOut.Bytes.AddRange(File.ReadAllBytes(Me.fileOpen.FileName))
+                Me._serverOut.Bytes.AddRange(bytes)
                 Me.hexServerOut.Refresh()
                 Me.hexServerOut.VScrollBarVisible = False
                 Me.hexServerOut.VScrollBarVisible = True

@@ -288,10 +288,9 @@ Public Class frmPacketDisplay
     Private Sub btnStripNulls_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnStripNulls.Click
         Me._showWaitCursor(True)
         Me._Packet.Bytes.Clear()
-        ' Rebuilt from the captured raw bytes, so edits made in the hex view are lost. ASCII
-        ' decoding turns every byte above 0x7F into "?" (0x3F), so non-null bytes can change
-        ' too, not just disappear.
-        Me._Packet.Bytes.AddRange(Encoding.ASCII.GetBytes(Encoding.ASCII.GetString(Me.thisPacket.Raw).Replace(ChrW(0), "").ToCharArray))
+        ' Rebuilt from the captured raw bytes, so edits made in the hex view are lost. Every
+        ' other byte stays as it was.
+        Me._Packet.Bytes.AddRange(Array.FindAll(Me.thisPacket.Raw, Function(b As Byte) b <> 0))
         Me.hexPacket.Refresh()
         ' Turning the scroll bar off and on makes the box recompute its lines and scroll range
         ' for the new length, since the bytes went straight into the list.

@@ -141,6 +141,7 @@ Public Class frmProcessProps
             Me.lblElapsedTime2.Text = DateTime.Now.Subtract(_thisProcess.StartTime).ToString()
         Catch
             Me.lblModules2.Text = "N/A"
+            Me.lblHandles2.Text = "N/A"
             Me.lblStartTime2.Text = "N/A"
             Me.lblCPUTime2.Text = "N/A"
             Me.lblUserTime2.Text = "N/A"
@@ -170,7 +171,7 @@ Public Class frmProcessProps
 
 				With Me.lvModules.Items.Add(fp.ModuleName)
 					.SubItems.Add(fp.ModuleMemorySize.ToString() & " B")
-					.SubItems.Add(modMain.FormatHandle(fp.EntryPointAddress.ToInt32()))
+					.SubItems.Add(fp.EntryPointAddress.ToString("x8"))
                     .ToolTipText = fp.FileName
                     ' The ProcessModule is kept so the double-click handler can show its version
                     ' details.
@@ -208,7 +209,7 @@ Public Class frmProcessProps
         Dim hi As ListViewHitTestInfo = lvModules.HitTest(lvModules.PointToClient(Control.MousePosition))
 
         ' Show file information if an item is selected
-        If lvModules.SelectedItems(0).Equals(hi.Item) Then
+        If lvModules.SelectedItems.Count > 0 AndAlso lvModules.SelectedItems(0).Equals(hi.Item) Then
             ' Tag is Object, so these members are resolved late-bound on the stored ProcessModule.
             MessageBox.Show(hi.Item.Tag.FileVersionInfo.ToString(), CStr(hi.Item.Tag.ModuleName), MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If

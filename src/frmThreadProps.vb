@@ -82,7 +82,7 @@ Public Class frmThreadProps
             lblCPUTime2.Text = Me._thisThread.UserProcessorTime.Add(Me._thisThread.PrivilegedProcessorTime).ToString
             lblUserTime2.Text = Me._thisThread.UserProcessorTime.ToString
             lblPrivilegedTime2.Text = Me._thisThread.PrivilegedProcessorTime.ToString
-            lblElapsedTime2.Text = Me._thisThread.TotalProcessorTime.ToString
+            lblElapsedTime2.Text = DateTime.Now.Subtract(Me._thisThread.StartTime).ToString
         Catch
             lblStartTime2.Text = "N/A"
             lblCPUTime2.Text = "N/A"

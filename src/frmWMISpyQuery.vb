@@ -100,8 +100,9 @@ Public Class frmWMISpyQuery
             ' Any error from the dialog is ignored silently by the outer Try.
             If exportFile.ShowDialog() = DialogResult.OK AndAlso exportFile.FileName <> "" Then
                 _host._showWaitCursor(True)
+                Dim export As StreamWriter = Nothing
                 Try
-                    Dim export As New StreamWriter(exportFile.FileName)
+                    export = New StreamWriter(exportFile.FileName)
                     Dim str As String
 
                     ' do the columns
@@ -131,6 +132,7 @@ Public Class frmWMISpyQuery
 
                     export.Close()
                 Catch ex As Exception
+                    If export IsNot Nothing Then export.Dispose()
                     MessageBox.Show("Error: " + ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
                 _host._showWaitCursor(False)

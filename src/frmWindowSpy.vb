@@ -215,12 +215,10 @@ Public Class frmWindowSpy
 
     Private Sub tvSpy_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles tvSpy.NodeMouseClick
 
-        ' Selects the node clicked with the right button, or with the left when the buttons are
-        ' swapped. Every popup handler acts on SelectedNode, so this makes the menu target the
-        ' clicked node.
-        If (((e.Button = MouseButtons.Left) And SystemInformation.MouseButtonsSwapped) _
-            Or _
-            ((e.Button = MouseButtons.Right) And Not SystemInformation.MouseButtonsSwapped)) Then
+        ' Selects the node clicked with the right button; the event reports the logical button,
+        ' which swapped buttons already account for. Every popup handler acts on SelectedNode, so
+        ' this makes the menu target the clicked node.
+        If (e.Button = MouseButtons.Right) Then
             tvSpy.SelectedNode = e.Node
         End If
 

@@ -52,7 +52,7 @@ Module modMain
                     Case 0
                         Return OSType.Win95
                     Case 10
-                        If os.Version.Revision.ToString() = "2222A" Then
+                        If os.Version.Build = 2222 Then
                             Return OSType.Win98_2ndEd
                         Else
                             Return OSType.Win98
@@ -97,6 +97,7 @@ Module modMain
                 Return OSType.WinCE
         End Select
         os = Nothing
+        Return OSType.Unknown
     End Function
     Public Enum OSType As Integer
         WinXP

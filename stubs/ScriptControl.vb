@@ -50,7 +50,9 @@ Public Class ScriptControl
         Return value
     End Function
 
+    ''' <summary>Back to the state after creation: no code and no objects.</summary>
     Public Sub Reset()
         _functions.Clear()
+        _objects.Clear()
     End Sub
 End Class

@@ -102,6 +102,11 @@ Public Class DOMSpyTests
         SelectRow(frm.lvAttribs, "id")
         Raise(frm.lvAttribs, "OnKeyUp", New KeyEventArgs(Keys.Delete))
         Assert.StartsWith("<h1 id="""" style=""font-size: 20px"">", heading.Tag.outerHTML)
+
+        ' One styles object sets a style and reads it back.
+        Dim styles As New clsHTMLStyles(heading.Tag)
+        styles("color") = "green"
+        Assert.Equal("green", styles("color"))
     End Sub
 
     <Fact>
@@ -110,7 +115,11 @@ Public Class DOMSpyTests
         frm.lblExpose.PerformClick()
         Dim second As TreeNode = NodeOf("<p id=""second"">")
         Assert.Equal("<p id=""second"">Second para</P>", second.Text)
-        frm.tvSpy.SelectedNode = second
+        ' With the page selected, a right-click on the element makes the popup act on it.
+        frm.tvSpy.SelectedNode = frm.tvSpy.Nodes(0)
+        second.EnsureVisible()
+        Raise(frm.tvSpy, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, second.Bounds.X + 2, second.Bounds.Y + 2, 0))
+        Assert.Same(second, frm.tvSpy.SelectedNode)
         DialogsOf(Sub() frm.mnuEditText.PerformClick(), answer:=Sub(box)
                                                                     Dim edit As frmEditDialog = CType(box, frmEditDialog)
                                                                     Assert.Equal("Second para", edit.txtEdit.Text)

@@ -48,6 +48,20 @@ Public Class IPSpyTests
     End Sub
 
     <Fact>
+    Public Sub AClientThatResetsLeavesTheServerListening()
+        frm.txtServerHost.Text = "127.0.0.1" : frm.txtServerPort.Text = port
+        Click(frm.btnServerCmd)
+        For Each round As Integer In {1, 2}
+            Dim peer As New Net.Sockets.Socket(Net.Sockets.AddressFamily.InterNetwork, Net.Sockets.SocketType.Stream, Net.Sockets.ProtocolType.Tcp)
+            peer.Connect("127.0.0.1", CInt(port))
+            Assert.True(WaitFor(Function() frm.lblServer.Text.StartsWith("Server: Connection from 127.0.0.1:")))
+            peer.LingerState = New Net.Sockets.LingerOption(True, 0)
+            peer.Close()
+            Assert.True(WaitFor(Function() frm.lblServer.Text.StartsWith("Server: Disconnect from 127.0.0.1:")))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub UdpClientAndServerExchangeBytes()
         frm.radUDP.Checked = True
         ListenAndConnect("127.0.0.1")
@@ -55,6 +69,9 @@ Public Class IPSpyTests
         SendAndReceive(frm.hexClientOut, frm.btnClientSendData, frm.hexServerIn, {10, 20})
         SendAndReceive(frm.hexServerOut, frm.btnServerSendData, frm.hexClientIn, {30, 40, 50})
         Assert.Equal("Client: Recv 3 byte(s)", frm.lblClient.Text)
+        Using client As New clsUdpClient("127.0.0.1", CInt(port))
+            Assert.Equal("127.0.0.1:" & port, client.ToString)
+        End Using
     End Sub
 
     <Fact>

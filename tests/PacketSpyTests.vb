@@ -105,7 +105,7 @@ Public Class PacketSpyTests
         Assert.Equal({"Enter the text to find:"}, DialogsOf(Sub() view.btnFind.PerformClick(), "B"))
         Assert.Equal(43L, view.hexPacket.SelectionStart)
         view.btnStripNulls.PerformClick()
-        Assert.Equal(raw.Length - raw.Count(Function(b) b = 0), view.hexPacket.ByteProvider.Length)
+        Assert.Equal(raw.Where(Function(b) b <> 0).ToArray, view.hexPacket.ByteProvider.Bytes.GetBytes)
         Assert.False(view.btnStripNulls.Enabled)
     End Sub
 

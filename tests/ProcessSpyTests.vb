@@ -87,6 +87,9 @@ Public Class ProcessSpyTests
         Assert.Equal("Normal", props.cboPriority.Text)
         Assert.Equal("0", props.lblBasePriority2.Text)
         Assert.True(Math.Abs((Date.Parse(props.lblStartTime2.Text) - child.StartTime).TotalSeconds) < 2)
+        ' Elapsed is the time since the thread started, not its processor time.
+        Assert.True(Math.Abs((TimeSpan.Parse(props.lblElapsedTime2.Text) - (Date.Now - child.StartTime)).TotalSeconds) < 2)
+        Assert.NotEqual(props.lblCPUTime2.Text, props.lblElapsedTime2.Text)
 
         props.cboPriority.Text = "Below Normal"
         Click(props.btnApply)
