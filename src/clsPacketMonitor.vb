@@ -293,10 +293,10 @@ Public Class clsPacketMonitor
         ''' bytes per row in hex followed by the same bytes as text. Example: a 20-byte packet gives
         ''' a full row and a row of 4, padded by (16 - 4) * 3 = 36 spaces so its text lines up.
         ''' </summary>
-        Public Overloads Function ToString(raw__1 As Boolean) As String
+        Public Overloads Function ToString(rawText As Boolean) As String
             Dim sb As New Text.StringBuilder(Raw.Length)
 
-            If raw__1 Then
+            If rawText Then
                 For i As Integer = 0 To Raw.Length - 1
                     If Raw(i) > 31 Then
                         sb.Append(Chr(Raw(i)))

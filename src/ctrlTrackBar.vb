@@ -64,8 +64,8 @@ Public Class ctrlTrackBar
         ' The 22-pixel thumb starts 8 pixels above the 4-pixel track, and sits at the value as
         ' OnValueChanged places it (at TrackRect.X for Minimum).
         ThumbRect.Y = TrackRect.Y - 8
-        Dim mod_ As Double = (Maximum - Minimum) / (Me.ClientRectangle.Width - 26)
-        ThumbRect.X = 13 + If(mod_ = 0, 0, (Value / mod_) - (Minimum / mod_)) - (ThumbRect.Width / 2)
+        Dim unitsPerPixel As Double = (Maximum - Minimum) / (Me.ClientRectangle.Width - 26)
+        ThumbRect.X = 13 + If(unitsPerPixel = 0, 0, (Value / unitsPerPixel) - (Minimum / unitsPerPixel)) - (ThumbRect.Width / 2)
 
         ' With no ticks the tick rectangles keep their old values; painting skips them.
         If TickStyle = Windows.Forms.TickStyle.None Then Exit Sub
@@ -88,8 +88,8 @@ Public Class ctrlTrackBar
         ' Minimum 0, Maximum 100 and width 226 this is 100 / 200 = 0.5, so Value 50 puts the thumb
         ' centre at 13 + 100 = 113 and its left edge at 108. With Maximum equal to Minimum the
         ' thumb stays at the left.
-        Dim mod_ As Double = (Maximum - Minimum) / (Me.ClientRectangle.Width - 26)
-        ThumbRect.X = 13 + If(mod_ = 0, 0, (Value / mod_) - (Minimum / mod_)) - (ThumbRect.Width / 2)
+        Dim unitsPerPixel As Double = (Maximum - Minimum) / (Me.ClientRectangle.Width - 26)
+        ThumbRect.X = 13 + If(unitsPerPixel = 0, 0, (Value / unitsPerPixel) - (Minimum / unitsPerPixel)) - (ThumbRect.Width / 2)
         Me.Invalidate()
     End Sub
 
@@ -153,11 +153,11 @@ Public Class ctrlTrackBar
                     Dim TickZero As Integer            'as integer to avoid rounding problems
 
                     'This will calculate the position of the zero tick
-                    Dim mod_ As Double = (Maximum - Minimum) / (Me.ClientRectangle.Width - 26)
+                    Dim unitsPerPixel As Double = (Maximum - Minimum) / (Me.ClientRectangle.Width - 26)
                     ' Pixel where value zero would fall, so a tick for value i sits at TickZero +
-                    ' i / mod_. With Minimum 20 and mod_ 0.5 this is 13 - 40 = -27, and the
-                    ' Minimum tick lands at -27 + 40 = 13.
-                    TickZero = 13 - (Minimum / mod_)
+                    ' i / unitsPerPixel. With Minimum 20 and unitsPerPixel 0.5 this is 13 - 40 =
+                    ' -27, and the Minimum tick lands at -27 + 40 = 13.
+                    TickZero = 13 - (Minimum / unitsPerPixel)
                     'Draw the ticks
                     PenTicks = New Pen(SystemColors.WindowText)
                     'the vertical position of the start of the ticks does not
@@ -173,8 +173,8 @@ Public Class ctrlTrackBar
                                 TickLine(0).Y = TickRectTop.Y
                             End If
 
-                            TickLine(0).X = TickZero + CInt(i / mod_)
-                            TickLine(1).X = TickZero + CInt(i / mod_)
+                            TickLine(0).X = TickZero + CInt(i / unitsPerPixel)
+                            TickLine(1).X = TickZero + CInt(i / unitsPerPixel)
                             e.Graphics.DrawLine(PenTicks, TickLine(0), TickLine(1))
                         Next
                     End If
@@ -188,8 +188,8 @@ Public Class ctrlTrackBar
                                 TickLine(1).Y = TickRectBottom.Bottom
                             End If
 
-                            TickLine(0).X = TickZero + CInt(i / mod_)
-                            TickLine(1).X = TickZero + CInt(i / mod_)
+                            TickLine(0).X = TickZero + CInt(i / unitsPerPixel)
+                            TickLine(1).X = TickZero + CInt(i / unitsPerPixel)
                             e.Graphics.DrawLine(PenTicks, TickLine(0), TickLine(1))
                         Next
                     End If

@@ -290,7 +290,7 @@ Public Class frmDOMSpy
     ''' <summary>
     ''' Tidies up resources used by this form
     ''' </summary>
-    Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub frmDOMSpy_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' The capture only exists while the finder is on; the cursor bitmaps are loaded in Load.
         If browserCapture IsNot Nothing Then
             browserCapture.Dispose()
