@@ -253,27 +253,25 @@ Public Class frmIPSpy
     ''' it. The Can* properties are wrapped because a failure should only disable the button.
     ''' </summary>
     Private Sub PrepareToolbar()
-        Dim hexSrc As Be.Windows.Forms.HexBox = Me.srcHex
         Try
-            Me.btnCut.Enabled = hexSrc.CanCut
+            Me.btnCut.Enabled = Me.srcHex.CanCut
         Catch
             Me.btnCut.Enabled = False
         End Try
         Try
-            Me.btnCopy.Enabled = hexSrc.CanCopy
+            Me.btnCopy.Enabled = Me.srcHex.CanCopy
         Catch
             Me.btnCopy.Enabled = False
         End Try
         Try
-            Me.btnPaste.Enabled = hexSrc.CanPaste
+            Me.btnPaste.Enabled = Me.srcHex.CanPaste
         Catch
             Me.btnPaste.Enabled = False
         End Try
         ' Delete needs a selection. Select All and Find need at least one byte.
-        Me.btnDelete.Enabled = hexSrc.SelectionLength > 0
-        Me.btnSelectAll.Enabled = hexSrc.ByteProvider.Length > 0
-        Me.btnFind.Enabled = hexSrc.ByteProvider.Length > 0
-        hexSrc = Nothing
+        Me.btnDelete.Enabled = Me.srcHex.SelectionLength > 0
+        Me.btnSelectAll.Enabled = Me.srcHex.ByteProvider.Length > 0
+        Me.btnFind.Enabled = Me.srcHex.ByteProvider.Length > 0
     End Sub
 
     Private Sub _showWaitCursor(ByVal bShow As Boolean)
@@ -888,16 +886,16 @@ Public Class frmIPSpy
 
     Private Sub btnCut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCut.Click
         If Not Me.srcHex Is Nothing Then
-            Dim bCancopy As Boolean = False
+            Dim bCut As Boolean = False
             Try
                 If Me.srcHex.CanCut Then
                     Me.srcHex.Cut()
-                    bCancopy = True
+                    bCut = True
                 End If
             Catch : End Try
             ' After a successful Cut, any selection still reported is deleted from the provider
             ' directly and then cleared.
-            If bCancopy And Me.srcHex.SelectionLength > 0 Then
+            If bCut And Me.srcHex.SelectionLength > 0 Then
                 Try
                     Me.srcHex.ByteProvider.DeleteBytes(Me.srcHex.SelectionStart, Me.srcHex.SelectionLength)
                 Catch : End Try

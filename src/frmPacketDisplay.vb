@@ -131,8 +131,8 @@ Public Class frmPacketDisplay
         If Me.MinimumSize.Width > 0 Then
             ' 11 bytes at the minimum width, plus one for every 36 pixels more. For example,
             ' width 600, minimum 488, border 4: (600 - 488 - 4) / 36 = 3, so 14 bytes.
-            Dim BytesPerLine As Integer = 11 + (Math.Round((((Me.Size.Width - Me.MinimumSize.Width) - SystemInformation.FrameBorderSize.Width) / 36)))
-            Me.hexPacket.BytesPerLine = BytesPerLine
+            Dim iBytesPerLine As Integer = BytesPerLine + (Math.Round((((Me.Size.Width - Me.MinimumSize.Width) - SystemInformation.FrameBorderSize.Width) / 36)))
+            Me.hexPacket.BytesPerLine = iBytesPerLine
         End If
     End Sub
     '

@@ -182,48 +182,48 @@ Public Class frmPacketSpy
             End If
 
             If matchFilter AndAlso txtPort.Text <> "" Then
-                Dim tempValue As Boolean = False
-                Dim test As String
+                Dim portMatches As Boolean = False
+                Dim port As String
 
                 If p.Source.Contains(":") Then
-                    test = p.Source.Split(":"c)(1)
-                    If txtPort.Text = test Then
-                        tempValue = True
+                    port = p.Source.Split(":"c)(1)
+                    If txtPort.Text = port Then
+                        portMatches = True
                     End If
                 End If
 
-                If Not (tempValue) AndAlso p.Destination.Contains(":") Then
-                    test = p.Destination.Split(":"c)(1)
-                    If txtPort.Text = test Then
-                        tempValue = True
+                If Not (portMatches) AndAlso p.Destination.Contains(":") Then
+                    port = p.Destination.Split(":"c)(1)
+                    If txtPort.Text = port Then
+                        portMatches = True
                     End If
                 End If
 
                 ' A packet passes if either its source or its destination port matches.
-                matchFilter = tempValue
+                matchFilter = portMatches
             End If
 
             If matchFilter AndAlso txtIP.Text <> "" Then
-                Dim tempValue As Boolean = False
-                Dim test As String
+                Dim ipMatches As Boolean = False
+                Dim ip As String
 
                 If p.Source.Contains(":") Then
                     ' The IP is the text before the colon. It must equal the filter exactly, so
                     ' partial addresses never match.
-                    test = p.Source.Split(":"c)(0)
-                    If txtIP.Text = test Then
-                        tempValue = True
+                    ip = p.Source.Split(":"c)(0)
+                    If txtIP.Text = ip Then
+                        ipMatches = True
                     End If
                 End If
 
-                If Not (tempValue) AndAlso p.Destination.Contains(":") Then
-                    test = p.Destination.Split(":"c)(0)
-                    If txtIP.Text = test Then
-                        tempValue = True
+                If Not (ipMatches) AndAlso p.Destination.Contains(":") Then
+                    ip = p.Destination.Split(":"c)(0)
+                    If txtIP.Text = ip Then
+                        ipMatches = True
                     End If
                 End If
 
-                matchFilter = tempValue
+                matchFilter = ipMatches
             End If
 
             If (matchFilter) Then
