@@ -9,9 +9,10 @@ Public Class frmProcessProps
     Private _thisPriority As ProcessPriorityClass
     ''' <summary>
     ''' Order must match the cboPriority items, because a combo index is used directly as an index
-    ''' here; the values are the ProcessPriorityClass numbers (Real-Time = 256 … Idle = 64).
+    ''' here.
     ''' </summary>
-    Private priorityList As Integer() = {256, 128, 32768, 32, 16384, 64}
+    Private priorityList As Integer() = {ProcessPriorityClass.RealTime, ProcessPriorityClass.High, _
+        ProcessPriorityClass.AboveNormal, ProcessPriorityClass.Normal, ProcessPriorityClass.BelowNormal, ProcessPriorityClass.Idle}
 
     ' Constructors
     Public Sub New(ByVal objWindow As clsWindowObject)
@@ -86,14 +87,6 @@ Public Class frmProcessProps
         ' Set form caption
         Me.Text &= modMain.FormatHandle(_thisProcess.Id)
 
-        ' Priority array values
-        ' 256 (SPY_REALTIME_PRIORITY_CLASS)
-        ' 128 (SPY_HIGH_PRIORITY_CLASS)
-        ' 32768 (SPY_ABOVE_NORMAL_PRIORITY_CLASS)
-        ' 32 (SPY_NORMAL_PRIORITY_CLASS)
-        ' 16384 (SPY_BELOW_NORMAL_PRIORITY_CLASS)
-        ' 64 (SPY_IDLE_PRIORITY_CLASS)
-
         Try
 
             ' Reading the priority class can throw for processes this account may not open; the
@@ -167,18 +160,18 @@ Public Class frmProcessProps
         Try
 
 			' Any exception disables the whole list; items added before the failure stay in it.
-			For Each fp As ProcessModule In _thisProcess.Modules
+			For Each procModule As ProcessModule In _thisProcess.Modules
 
-				With Me.lvModules.Items.Add(fp.ModuleName)
-					.SubItems.Add(fp.ModuleMemorySize.ToString() & " B")
-					.SubItems.Add(fp.EntryPointAddress.ToString("x8"))
-                    .ToolTipText = fp.FileName
+				With Me.lvModules.Items.Add(procModule.ModuleName)
+					.SubItems.Add(procModule.ModuleMemorySize.ToString() & " B")
+					.SubItems.Add(procModule.EntryPointAddress.ToString("x8"))
+                    .ToolTipText = procModule.FileName
                     ' The ProcessModule is kept so the double-click handler can show its version
                     ' details.
-                    .Tag = fp
+                    .Tag = procModule
 
                     ' Select main module
-					If fp.ModuleName = _thisProcess.MainModule.ModuleName Then
+					If procModule.ModuleName = _thisProcess.MainModule.ModuleName Then
 						.Selected = True
 					End If
 

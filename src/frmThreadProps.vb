@@ -6,10 +6,11 @@ Public Class frmThreadProps
     Private _thisPriority As ThreadPriorityLevel
     ''' <summary>
     ''' Each index matches the cboPriority item at the same position, holding its
-    ''' ThreadPriorityLevel value (Time-Critical 15 down to Idle -15). Reordering either list makes
-    ''' Apply set a different priority than the one shown.
+    ''' ThreadPriorityLevel value. Reordering either list makes Apply set a different priority than
+    ''' the one shown.
     ''' </summary>
-    Private priorityList() As Integer = {15, 2, 1, 0, -1, -2, -15}
+    Private priorityList() As Integer = {ThreadPriorityLevel.TimeCritical, ThreadPriorityLevel.Highest, _
+        ThreadPriorityLevel.AboveNormal, ThreadPriorityLevel.Normal, ThreadPriorityLevel.BelowNormal, ThreadPriorityLevel.Lowest, ThreadPriorityLevel.Idle}
     Sub New(ByVal objWindow As clsWindowObject)
         Me.New(objWindow.ProcessId, objWindow.ThreadId)
     End Sub
