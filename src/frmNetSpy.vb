@@ -88,29 +88,29 @@ Public Class frmNetSpy
         'conversion status code to string
         's:code
         Select Case s
-            Case 0
+            Case MIB_TCP_STATE_CLOSED
                 c_state = "CLOSED"
-            Case 1
+            Case MIB_TCP_STATE_LISTEN
                 c_state = "LISTENING"
-            Case 2
+            Case MIB_TCP_STATE_SYN_SENT
                 c_state = "SYN_SENT"
-            Case 3
+            Case MIB_TCP_STATE_SYN_RCVD
                 c_state = "SYN_RCVD"
-            Case 4
+            Case MIB_TCP_STATE_ESTAB
                 c_state = "ESTABLISHED"
-            Case 5
+            Case MIB_TCP_STATE_FIN_WAIT1
                 c_state = "FIN_WAIT1"
-            Case 6
+            Case MIB_TCP_STATE_FIN_WAIT2
                 c_state = "FIN_WAIT2"
-            Case 7
+            Case MIB_TCP_STATE_CLOSE_WAIT
                 c_state = "CLOSE_WAIT"
-            Case 8
+            Case MIB_TCP_STATE_CLOSING
                 c_state = "CLOSING"
-            Case 9
+            Case MIB_TCP_STATE_LAST_ACK
                 c_state = "LAST_ACK"
-            Case 10
+            Case MIB_TCP_STATE_TIME_WAIT
                 c_state = "TIME_WAIT"
-            Case 11
+            Case MIB_TCP_STATE_DELETE_TCB
                 c_state = "DELETE_TCB"
             Case Else
                 c_state = "UNDEFINED"
@@ -230,9 +230,9 @@ Public Class frmNetSpy
 
         lvNetSpy.Items.Clear()
         lblStatus.Text = ""
-        Dim sec As Integer
+        Dim sortTable As Integer
         Dim nbyte() As Byte
-        Dim Value As Integer
+        Dim rowCount As Integer
         Dim counter As Integer
         Dim size As Integer
         Dim Total As Integer = 0
@@ -241,22 +241,22 @@ Public Class frmNetSpy
 
         nbyte = New Byte() {}
         size = 0
-        sec = 1 'Sort the table
+        sortTable = 1 'Sort the table
         ' This first call has no buffer and only writes the required byte count into size.
-        GetTcpTable(Nothing, size, sec)
+        GetTcpTable(Nothing, size, sortTable)
         ' Makes an array of exactly size bytes, which is empty if size is still 0.
         ReDim nbyte(size - 1)
 
         ' If the table grew since the size query, this call does not return ERROR_SUCCESS and no
         ' TCP rows are added this time.
-        If GetTcpTable(nbyte, size, sec) = ERROR_SUCCESS Then
+        If GetTcpTable(nbyte, size, sortTable) = ERROR_SUCCESS Then
             Dim ptrres As IntPtr
             Dim rowlen As Integer
             Dim RowTCP As MIB_TCPROW
             rowlen = Runtime.InteropServices.Marshal.SizeOf(GetType(MIB_TCPROW)) 'Length of each row
             'Retrieve the number of rows. (DWORD -> 4 bytes=int)
-            Value = BitConverter.ToInt32(nbyte, 0)
-            For counter = 0 To Value - 1
+            rowCount = BitConverter.ToInt32(nbyte, 0)
+            For counter = 0 To rowCount - 1
                 'Retrieve each record separately. Needs to be allocated upon each record retrieval.
                 ptrres = Runtime.InteropServices.Marshal.AllocHGlobal(rowlen) 'Temp buffer
                 ' Rows follow the 4-byte count, so row n starts at 4 + n * rowlen. For example,
@@ -298,15 +298,15 @@ Public Class frmNetSpy
 
 
         size = 0
-        GetUdpTable(Nothing, size, sec)
+        GetUdpTable(Nothing, size, sortTable)
         ReDim nbyte(size - 1)
-        If GetUdpTable(nbyte, size, sec) = ERROR_SUCCESS Then
+        If GetUdpTable(nbyte, size, sortTable) = ERROR_SUCCESS Then
             Dim ptrres As IntPtr
             Dim rowlen As Integer
             Dim RowUDP As MIB_UDPROW
             rowlen = Runtime.InteropServices.Marshal.SizeOf(GetType(MIB_UDPROW))
-            Value = BitConverter.ToInt32(nbyte, 0)
-            For counter = 0 To Value - 1
+            rowCount = BitConverter.ToInt32(nbyte, 0)
+            For counter = 0 To rowCount - 1
                 'Retrieve each record separately. Needs to be allocated upon each record retrieval.
                 ptrres = Runtime.InteropServices.Marshal.AllocHGlobal(rowlen) 'Temp buffer
                 ' Same layout as TCP with 8-byte rows, so row 3 starts at 4 + 3 * 8 = 28.
@@ -347,7 +347,7 @@ Public Class frmNetSpy
 
                 Dim state As String = .SubItems(3).Text
                 Dim portNumber As String
-                Dim localAddress As String
+                Dim remoteAddress As String
 
                 ' An established row takes its port and address from the remote end. Every other
                 ' state, including UDP's empty one, uses the local port with no address.
@@ -360,9 +360,9 @@ Public Class frmNetSpy
                     End If
 
                     ' Retrieve the address
-                    localAddress = ""
+                    remoteAddress = ""
                     If .SubItems(2).Text.Contains(":") Then
-                        localAddress = .SubItems(2).Text.Split(New Char() {":"c})(0).Trim()
+                        remoteAddress = .SubItems(2).Text.Split(New Char() {":"c})(0).Trim()
                     End If
 
                     ' Attempt to resolve port names
@@ -372,15 +372,15 @@ Public Class frmNetSpy
                         portNumber = GetPortNumber(portNumber)
                     End If
 
-                    If localAddress = "localhost" Then
+                    If remoteAddress = "localhost" Then
                         ' Current address was resolved from "localhost" to current host ip, make it blank again
-                        localAddress = ""
+                        remoteAddress = ""
                     ElseIf mnuResolveAddresses.Checked Then
                         ' Convert the current host IP, if applicable
-                        localAddress = HostNameToIP(localAddress)
+                        remoteAddress = HostNameToIP(remoteAddress)
                     End If
 
-                    Dim frmPS = New frmPacketSpy(protocolName, portNumber, localAddress)
+                    Dim frmPS = New frmPacketSpy(protocolName, portNumber, remoteAddress)
                     frmPS.Show(Me)
                     frmPS = Nothing
                 Else
