@@ -1,4 +1,4 @@
-Imports System.Data.ODBC
+Imports System.Data.Odbc
 
 ''' <summary>
 ''' Wraps one OdbcConnection. Every query method catches its own exceptions, stores them in

@@ -496,18 +496,18 @@ Public Class frmProcessSpy
     Handles lblFind.Click
         ' Static keeps the last search text between calls. It is reset to "" when nothing is
         ' found, so the next F3 asks for new text.
-        Static val As String = ""
+        Static strFind As String = ""
         Dim inputString As String = ""
         ' A Nothing event argument means the call came from F3. With remembered text, the search
         ' repeats without prompting.
-        If e Is Nothing And Not val = "" Then
+        If e Is Nothing And Not strFind = "" Then
             ' Find Next clicked
-            inputString = val
+            inputString = strFind
         Else
             ' Ask the user what to find
             inputString = InputBox("Enter the text to find:", _
                                    Application.ProductName, _
-                                   val)
+                                   strFind)
         End If
         If inputString <> "" Then
             ' The search covers only the selection's siblings and their subtrees. For a process
@@ -527,7 +527,7 @@ Public Class frmProcessSpy
                 inputString = ""
             End If
         End If
-        val = inputString
+        strFind = inputString
     End Sub
 #End Region
 End Class

@@ -59,17 +59,17 @@ Public Class frmTraceRoute
     Private Sub traceRt_RouteNodeFound(ByVal sender As Object, ByVal e As ctrlTraceRoute.RouteNodeFoundEventArgs) Handles traceRt.RouteNodeFound
         ' The hop number is the count of nodes received so far, not a value from the event. For
         ' example, the third node is shown as "3".
-        Dim i As ListViewItem = lvTraceRoute.Items.Add((lastHop + 1).ToString)
-        i.SubItems.Add(e.Node.Address.ToString)
+        Dim li As ListViewItem = lvTraceRoute.Items.Add((lastHop + 1).ToString)
+        li.SubItems.Add(e.Node.Address.ToString)
         Try
             ' A failed reverse lookup adds an empty cell, so Time stays in the fourth column.
             Dim hostInf As IPHostEntry = Dns.GetHostEntry(e.Node.Address.ToString)
-            i.SubItems.Add(hostInf.HostName)
+            li.SubItems.Add(hostInf.HostName)
         Catch
-            i.SubItems.Add("")
+            li.SubItems.Add("")
         End Try
         ' Hops that did not reply with Success show "*" instead of a time.
-        i.SubItems.Add(IIf(e.Node.Status = IPStatus.Success, e.Node.RoundTripTime.ToString & " ms", "*"))
+        li.SubItems.Add(IIf(e.Node.Status = IPStatus.Success, e.Node.RoundTripTime.ToString & " ms", "*"))
         lastHop += 1
     End Sub
 
