@@ -61,11 +61,10 @@ Public Class ctrlTrackBar
         ThumbRect.Width = 10
         ThumbRect.Height = 22
 
-        ' The 22-pixel thumb starts 8 pixels above the 4-pixel track, and sits at the value as
-        ' OnValueChanged places it (at TrackRect.X for Minimum).
+        ' The 22-pixel thumb starts 8 pixels above the 4-pixel track, and sits at the value (at
+        ' TrackRect.X for Minimum).
         ThumbRect.Y = TrackRect.Y - 8
-        Dim unitsPerPixel As Double = (Maximum - Minimum) / (Me.ClientRectangle.Width - 26)
-        ThumbRect.X = 13 + If(unitsPerPixel = 0, 0, (Value / unitsPerPixel) - (Minimum / unitsPerPixel)) - (ThumbRect.Width / 2)
+        _placeThumb()
 
         ' With no ticks the tick rectangles keep their old values; painting skips them.
         If TickStyle = Windows.Forms.TickStyle.None Then Exit Sub
@@ -84,13 +83,17 @@ Public Class ctrlTrackBar
     Protected Overrides Sub OnValueChanged(ByVal e As EventArgs)
         MyBase.OnValueChanged(e)
         If VisualStyleRenderer.IsSupported = False Then Exit Sub
+        _placeThumb()
+        Me.Invalidate()
+    End Sub
+
+    Private Sub _placeThumb()
         ' Value units per pixel over the width left after a 13-pixel margin on each side. With
         ' Minimum 0, Maximum 100 and width 226 this is 100 / 200 = 0.5, so Value 50 puts the thumb
         ' centre at 13 + 100 = 113 and its left edge at 108. With Maximum equal to Minimum the
         ' thumb stays at the left.
         Dim unitsPerPixel As Double = (Maximum - Minimum) / (Me.ClientRectangle.Width - 26)
         ThumbRect.X = 13 + If(unitsPerPixel = 0, 0, (Value / unitsPerPixel) - (Minimum / unitsPerPixel)) - (ThumbRect.Width / 2)
-        Me.Invalidate()
     End Sub
 
     Protected Overrides Sub OnMouseMove(ByVal e As System.Windows.Forms.MouseEventArgs)

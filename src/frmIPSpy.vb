@@ -274,6 +274,18 @@ Public Class frmIPSpy
         Me.btnFind.Enabled = Me.srcHex.ByteProvider.Length > 0
     End Sub
 
+    ''' <summary>
+    ''' The bytes of a file, or Nothing once the reason it cannot be read has been shown.
+    ''' </summary>
+    Private Function _readFile(ByVal fileName As String) As Byte()
+        Try
+            Return File.ReadAllBytes(fileName)
+        Catch ex As Exception
+            MessageBox.Show("Error: " & ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return Nothing
+        End Try
+    End Function
+
     Private Sub _showWaitCursor(ByVal bShow As Boolean)
         If bShow Then
             ' Cursor covers the form itself, and UseWaitCursor also covers its child controls.
@@ -647,13 +659,8 @@ Public Class frmIPSpy
             If Me.fileOpen.ShowDialog() = DialogResult.OK AndAlso Me.fileOpen.FileName <> "" Then
                 ' The file is read before the buffer is cleared, so one that fails to read leaves
                 ' the buffer as it was; the read error is shown.
-                Dim bytes As Byte()
-                Try
-                    bytes = File.ReadAllBytes(Me.fileOpen.FileName)
-                Catch ex As Exception
-                    MessageBox.Show("Error: " & ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    Return
-                End Try
+                Dim bytes As Byte() = Me._readFile(Me.fileOpen.FileName)
+                If bytes Is Nothing Then Return
                 Me._clientOut.Bytes.Clear()
                 Me._clientOut.Bytes.AddRange(bytes)
                 Me.hexClientOut.Refresh()
@@ -683,13 +690,8 @@ Public Class frmIPSpy
     Private Sub btnServerLoadFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnServerLoadFile.Click
         Try
             If Me.fileOpen.ShowDialog() = DialogResult.OK AndAlso Me.fileOpen.FileName <> "" Then
-                Dim bytes As Byte()
-                Try
-                    bytes = File.ReadAllBytes(Me.fileOpen.FileName)
-                Catch ex As Exception
-                    MessageBox.Show("Error: " & ex.Message, Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    Return
-                End Try
+                Dim bytes As Byte() = Me._readFile(Me.fileOpen.FileName)
+                If bytes Is Nothing Then Return
                 Me._serverOut.Bytes.Clear()
                 Me._serverOut.Bytes.AddRange(bytes)
                 Me.hexServerOut.Refresh()
