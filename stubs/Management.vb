@@ -47,14 +47,11 @@ Namespace Global.System.Management
     Public Class ManagementScope
         Public ReadOnly Property Host As String
         Public ReadOnly Property NamespacePath As String
-        Public ReadOnly Property Options As ConnectionOptions
-        Public ReadOnly Property IsConnected As Boolean
 
         Public Sub New(ByVal path As String, ByVal options As ConnectionOptions)
             Dim parts As String() = path.TrimStart("\"c).Split({"\"c}, 2)
             Host = parts(0)
             NamespacePath = If(parts.Length > 1, parts(1), "root\CIMV2")
-            Me.Options = options
         End Sub
 
         Public Sub Connect()
@@ -63,7 +60,6 @@ Namespace Global.System.Management
                 Throw New Runtime.InteropServices.COMException("The RPC server is unavailable. (Exception from HRESULT: 0x800706BA)", &H800706BA)
             End If
             If Not WmiData.Classes.ContainsKey(NamespacePath) Then Throw New ManagementException(ManagementStatus.InvalidNamespace)
-            _IsConnected = True
         End Sub
     End Class
 

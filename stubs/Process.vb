@@ -225,12 +225,6 @@ Public Class ProcessThread
         End Get
     End Property
 
-    Public ReadOnly Property TotalProcessorTime As TimeSpan
-        Get
-            Return UserProcessorTime + PrivilegedProcessorTime
-        End Get
-    End Property
-
     ''' <summary>The scheduler's priority of the thread now.</summary>
     Public ReadOnly Property CurrentPriority As Integer
         Get

@@ -310,12 +310,6 @@ Namespace Global.System.Windows.Forms
             End Get
         End Property
 
-        Public ReadOnly Property length As Integer
-            Get
-                Return _node.Attributes.Count
-            End Get
-        End Property
-
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return _node.Attributes.Select(Function(a) New DomAttribute(_node, a.Name)).ToList.GetEnumerator
         End Function
